@@ -44,6 +44,14 @@ Public Module Globals
         December = 12
     End Enum
 
+    ''' <summary>
+    ''' The chart period that CreateChart takes: hours of the week or months of the year.
+    ''' </summary>
+    Public Enum Period
+        P_WEEK = 1
+        P_YEAR = 2
+    End Enum
+
     Public Structure Week
         ''' <summary>
         ''' Array fields start as Nothing and must be sized before use.
