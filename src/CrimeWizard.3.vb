@@ -63,7 +63,7 @@ Partial Public Class CrimeWizard
                 WizardPageFilter.PreviousPage = Nothing
                 WizardPageFilter.NextPage = WizardPageHotspot
                 WizardFinishPage.PreviousPage = WizardPageHotspot
-                Wizard1.Tag = "Chart"
+                Wizard1.Tag = "Hotspot"
 
         End Select
 
@@ -232,6 +232,13 @@ Partial Public Class CrimeWizard
                     CreateAoristicPeriodic(sVar, "", False)
                 End If
                 Me.Close()
+            Case "Hotspot"
+                ' The hotspot dialog's own code makes the map from this page's options.
+                Dim Hotspots As New fclsHotspots
+                Hotspots.Overlay = lsPeriodicOverlays.SelectedIndex
+                Hotspots.Filter = rtbFormula.Text
+                Hotspots.CreateHotspotMap7(IIf(optOverlay.Checked, "Overlay", "Selection"), cboIterations.SelectedIndex + 1, optTIN.Checked, IIf(optScatterGrid.Checked, Val(txtCellSize.Text), 0))
+                Me.Close()
         End Select
 
     End Sub
@@ -356,7 +363,7 @@ Partial Public Class CrimeWizard
             ' Also reached when the try block threw. In that case tsgt24 stays False and every
             ' day's probability stays 0.
             SIS.SetInt(0, 0, "bTimeSpan24&", tsgt24)
-            If uchoice > 1 Then
+            If probArray(uchoice) > 1 Then
                 SIS.SetFlt(0, 0, "Probability#", -1)
             Else
                 SIS.SetFlt(0, 0, "Probability#", probArray(uchoice))

@@ -241,6 +241,7 @@ Partial Public Class CrimeWizard
 
     Private Sub lsPeriodicOverlays_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsPeriodicOverlays.SelectedIndexChanged
         Dim iError As Integer
+        Overlay = lsPeriodicOverlays.SelectedIndex
         Loader.SIS.GetOverlayFilter(lsPeriodicOverlays.SelectedIndex, "CurrentFilter")
         ' Remove is offered only when reading the overlay's filter reports no error.
         iError = Loader.SIS.GetInt(2, 0, "_ExecError&")

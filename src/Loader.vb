@@ -381,7 +381,20 @@ Public Class Loader
                 ' Periodic and hotspots share one button and one handler.
                 .Controls.Add(Periodic)
 
-                '4th item
+                '4th item: the wizard, a sub-item for each page it can start on
+                '-------------------------------------------------
+                Dim Wizard As New SisRibbonButton("Crime Analysis Wizard")
+                Wizard.LargeImage = True
+                Wizard.Help = "Step-by-step crime analysis."
+                Wizard.Description = "A wizard that leads through aoristic, timeline, periodic chart and hotspot analysis."
+                Wizard.SubItems.Add(New SisRibbonButton("Choose Analysis...", New SisClickHandler(AddressOf EditQueryWizardHandler)))
+                Wizard.SubItems.Add(New SisRibbonButton("Aoristic...", New SisClickHandler(AddressOf TemporalAoristicWizardHandler)))
+                Wizard.SubItems.Add(New SisRibbonButton("Timeline...", New SisClickHandler(AddressOf TemporalTimelineWizardHandler)))
+                Wizard.SubItems.Add(New SisRibbonButton("Periodic Chart...", New SisClickHandler(AddressOf PeriodicWizardHandler)))
+                Wizard.SubItems.Add(New SisRibbonButton("Hotspots...", New SisClickHandler(AddressOf HotspotsWizardHandler)))
+                .Controls.Add(Wizard)
+
+                '5th item
                 '-------------------------------------------------
                 If Dns.GetHostName() = "devhost.example" Then
                     ' ADD A DEBUGGER BUTTON HERE

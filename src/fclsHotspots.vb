@@ -77,7 +77,7 @@ Public Class fclsHotspots
         ' message box.
         Me.Close()
     End Sub
-    Private Sub CreateHotspotMap7(ByVal PointItems As String, ByVal Iterations As Integer, _
+    Friend Sub CreateHotspotMap7(ByVal PointItems As String, ByVal Iterations As Integer, _
     ByVal CreateAsTin As Boolean, ByVal CellSize As Double)
         'create filter if not exist
         Try
