@@ -53,7 +53,7 @@ Public Class Harness
     End Property
 
     Public Function Overlay(ByVal name As String) As SisOverlay
-        Return App.Documents.Last().Overlays.First(Function(o) o.Name = name)
+        Return App.Documents.Last().Overlays.Last(Function(o) o.Name = name)
     End Function
 
     Public Function Shown(ByVal name As String) As List(Of SisItem)
