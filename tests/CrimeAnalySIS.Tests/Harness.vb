@@ -119,6 +119,11 @@ Public Class Harness
         b.PerformClick()
     End Sub
 
+    ''' <summary>Raises a control's event as a user's action would, such as "OnClick".</summary>
+    Public Shared Sub Raise(ByVal c As Control, ByVal method As String)
+        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(c, {EventArgs.Empty})
+    End Sub
+
     Public Shared Function All(ByVal root As Control) As IEnumerable(Of Control)
         Return root.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
