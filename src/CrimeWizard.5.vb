@@ -360,7 +360,7 @@ Partial Public Class CrimeWizard
                 ChartWeek.Days(EndDayIndex).Hours(i) += dIncHourValue
             Next
             ' days
-            If tOffset > 1.1 And tOffset < 3 Then
+            If Int(tEnd.ToOADate) - Int(dEarliest) = 2 Then
                 ' setup the average day
                 Dim tAvDay As Date
                 ' tStart is the first day and can be partial
@@ -372,10 +372,9 @@ Partial Public Class CrimeWizard
                     ChartWeek.Days(DayIndex).Hours(i) += dIncHourValue
                 Next i
             Else
-                ' CInt rounds to the nearest whole number, with halves going to even; it does not
-                ' truncate. Example: 45000.75 + 1 gives 45002.
-                Dim StartNextDay As Integer = CInt(dEarliest + 1)
-                Dim EndNextDay As Integer = CInt(dLatest - 2)
+                ' The whole days strictly between the first and the last day.
+                Dim StartNextDay As Integer = Int(dEarliest) + 1
+                Dim EndNextDay As Integer = Int(tEnd.ToOADate) - 1
                 For x As Integer = StartNextDay To EndNextDay
                     ' x= date as Double
                     Dim tNextDay As Date = Date.FromOADate(x)

@@ -944,7 +944,7 @@ Public Class TitlePrompt
                 IncidentCount(iDayOfTheEarliestWeek) += 1
                 IncidentCount(iDayOfTheLatestWeek) += 1
                 'now calculate what to add for each hour slot on the days in between
-                If iConsiderationPeriod > 1.1 And iConsiderationPeriod < 3 Then
+                If Int(dtLatest.ToOADate) - Int(dEarliest) = 2 Then
                     'observed Time Period Covers 3 days (oldest, newest and one day in between)
                     Dim dtSingleCalendarDay As Date = Date.FromOADate(dEarliest + 1)
                     Dim iBetweenDayOfWeek As Integer = dtSingleCalendarDay.DayOfWeek
@@ -955,7 +955,7 @@ Public Class TitlePrompt
                     IncidentCount(iBetweenDayOfWeek) += 1
                 Else
                     'observed Time Period Covers MORE than 3 days (oldest, newest and more than one day in between)
-                    For i As Integer = dEarliest + 1 To dLatest - 2
+                    For i As Integer = Int(dEarliest) + 1 To Int(dtLatest.ToOADate) - 1
                         Dim dtSingleCalendarDay As Date = Nothing
                         Dim iBetweenDayOfWeek As Integer = 0
                         Dim iHourIndex As Integer = 0

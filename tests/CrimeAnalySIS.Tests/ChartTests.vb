@@ -86,4 +86,55 @@ Public Class ChartTests
         Assert.Contains("1 record(s) with missing 'Earliest' and/or 'Latest' values", h.Messages(0))
     End Sub
 
+    Private Shared Function Day(ByVal h As Harness, ByVal name As String) As Double()
+        Return Enumerable.Range(1, 24).Select(Function(slot) Cell(h, "Times", "TimeSlot&=" & slot & " and Day$='" & name & "'", "Incidents#")).ToArray()
+    End Function
+
+    Private Shared Sub Aoristic(ByVal h As Harness, ByVal no24 As Boolean, ByVal fallback As Boolean, ParamArray more As Action(Of Form)())
+        Chart(h, "", "", Sub(t)
+                             t.optAoristic.Checked = True
+                             t.cboEarliest.SelectedItem = "EarliestTime@"
+                             t.cboLatest.SelectedItem = "LatestTime@"
+                             t.cboDateTime.SelectedItem = "Earliest#"
+                             t.chkTimeSpan24.Checked = no24
+                             t.chkSingleTime.Checked = fallback
+                         End Sub, more)
+    End Sub
+
+    <Fact>
+    Public Sub SpansOverSeveralDaysFillEveryDayBetweenAndTheTwentyFourHourOptionDropsThem()
+        Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-09 10:00", "2026-01-12 08:00"})
+        Aoristic(h, False, False)
+        ' Fri 10:00 to Mon 09:00 is 71 hours, a 71st each
+        Dim share = Math.Round(1 / 71, 4)
+        Assert.Equal(Enumerable.Repeat(0.0, 10).Concat(Enumerable.Repeat(share, 14)), Day(h, "FRIDAY"))
+        Assert.Equal(Enumerable.Repeat(share, 24), Day(h, "SATURDAY"))
+        Assert.Equal(Enumerable.Repeat(share, 24), Day(h, "SUNDAY"))
+        Assert.Equal(Enumerable.Repeat(share, 9).Concat(Enumerable.Repeat(0.0, 15)), Day(h, "MONDAY"))
+        Aoristic(h, True, False)
+        Assert.Equal(0, Cell(h, "Days", "Day$='SATURDAY'", "Incidents#"))
+    End Sub
+
+    <Fact>
+    Public Sub ASpanOfThreeDaysFillsTheDayBetween()
+        Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-10 22:00", "2026-01-12 01:00"})
+        Aoristic(h, False, False)
+        ' Sat 22:00 to Mon 02:00 is 28 hours, a 28th each
+        Dim share = Math.Round(1 / 28, 4)
+        Assert.Equal(Enumerable.Repeat(share, 24), Day(h, "SUNDAY"))
+        Assert.Equal({share, share}, Day(h, "SATURDAY").Skip(22))
+        Assert.Equal({share, share, 0}, Day(h, "MONDAY").Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub ALatestBeforeTheEarliestIsReportedOrTakesTheSingleTimeWhenAsked()
+        Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-05 20:00", "2026-01-05 18:00"})
+        Aoristic(h, True, False)
+        Assert.Equal(0, Cell(h, "Days", "Day$='MONDAY'", "Incidents#"))
+        Assert.Contains("1 record(s) with the 'Latest' value earlier than the 'Earliest' value", h.Messages.Single())
+        Aoristic(h, True, True)
+        Assert.Equal(1, Cell(h, "Times", "TimeSlot&=21 and Day$='MONDAY'", "Incidents#"))
+        Assert.Single(h.Messages)
+    End Sub
+
 End Class
