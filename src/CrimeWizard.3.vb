@@ -221,14 +221,9 @@ Partial Public Class CrimeWizard
             Case "Chart"
                 Dim sVar As String
                 sVar = ""
-                If optSingle.Checked Then
-                    sVar = Me.cboDateTimeC.Text
-                    If Me.optWeekly.Checked Then
-                        CreatePeriodicWeek(sVar, "")
-                    Else
-                        CreatePeriodicYear(sVar, "")
-                    End If
-                ElseIf Me.optAoristic.Checked Then
+                ' The preview page has already made a single date chart, and the modeller now
+                ' works on that chart's document, so only the aoristic chart is made here.
+                If Me.optAoristic.Checked Then
                     CreateAoristicPeriodic(sVar, "", False)
                 End If
                 Me.Close()

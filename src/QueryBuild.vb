@@ -522,14 +522,14 @@ Public Class QueryBuild
         UnStrike(txtCol2)
         UnStrike(txtVal2)
         ' Highlights row 2 so the next added column or value fills the second condition.
-        SetBackColours(txtCol2, txtVal2)
+        SetBackColours(txtCol22, txtVal22)
     End Sub
 
     Private Sub optOr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optOr.Click
         WriteFormula()
         UnStrike(txtCol2)
         UnStrike(txtVal2)
-        SetBackColours(txtCol2, txtVal2)
+        SetBackColours(txtCol22, txtVal22)
     End Sub
 
     Private Sub lvwValues_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvwValues.Click

@@ -133,8 +133,8 @@ Namespace Cadcorp.SIS.GisLink.Library
             Return CDbl(SisObject.Coerce("x#", Evaluate(code, index, formula)))
         End Function
 
+        ''' <summary>Changes to the open item are kept as they are written.</summary>
         Public Sub UpdateItem()
-            OpenItem()
         End Sub
 
         Public Function GetDataset() As Integer

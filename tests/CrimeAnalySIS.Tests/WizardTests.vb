@@ -1,0 +1,176 @@
+Imports System.Reflection
+
+''' <summary>The crime analysis wizard, from its ribbon button's sub-items.</summary>
+Public Class WizardTests
+
+    ' A Burglary beat 1 Mon 5th 20:00-23:00; B Burglary beat 2 Tue 6th 21:30-Wed 01:30; C Theft beat 2 Wed 7th 08:00-09:00;
+    ' D Burglary beat 3 Sun 11th 18:00-Tue 13th 06:00
+    Private Shared Function Incidents() As Harness
+        Return New Harness({"0", "0", "Burglary", "1", "2026-01-05 20:00", "2026-01-05 23:00"},
+                           {"10", "0", "Burglary", "2", "2026-01-06 21:30", "2026-01-07 01:30"},
+                           {"64", "0", "Theft", "2", "2026-01-07 08:00", "2026-01-07 09:00"},
+                           {"64", "64", "Burglary", "3", "2026-01-11 18:00", "2026-01-13 06:00"})
+    End Function
+
+    Private Shared Function Probabilities(ByVal h As Harness, ByVal overlay As String) As Double()
+        Return h.Shown(overlay).Select(Function(i) Math.Round(CDbl(i.GetValue("Probability#")), 4)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub AoristicPathSummarisesThenMakesTheProbabilityOverlayForAnyWeekday()
+        Dim h = Incidents()
+        Dim summaries As New List(Of String)
+        h.Click("Crime Analysis Wizard/Aoristic...", Sub(f)
+                                                         Dim w = CType(f, CrimeWizard)
+                                                         w.cboEarliest.SelectedItem = "Earliest#"
+                                                         w.cboLatest.SelectedItem = "Earliest#"
+                                                         w.chk3.Checked = True
+                                                         w.cboDay3.SelectedItem = "Tuesday"
+                                                         w.chkTimeSpan24.Checked = False
+                                                         Harness.Press(w, "Next >")
+                                                         summaries.Add(w.WizardFinishPage.FinishText)
+                                                         Harness.Press(w, "< Back")
+                                                         w.cboLatest.SelectedItem = "Latest#"
+                                                         Harness.Press(w, "Next >")
+                                                         summaries.Add(w.WizardFinishPage.FinishText)
+                                                         Harness.Press(w, "Finish")
+                                                         Harness.Press(w, "Cancel")
+                                                     End Sub)
+        Assert.Contains("For the day of the week : Tuesday", summaries(1))
+        Assert.Contains("WARNING", summaries(0))
+        Assert.DoesNotContain("WARNING", summaries(1))
+        Assert.Equal({0, 0.625, 0, 0.1667}, Probabilities(h, "Specified Day - Tuesday"))
+    End Sub
+
+    <Fact>
+    Public Sub TimelinePathPlaysTheSlicesAndItsFinishButtonRemovesTheFilter()
+        Dim h = Incidents()
+        Dim seen As New List(Of String)
+        h.Click("Crime Analysis Wizard/Timeline...", Sub(f)
+                                                         Dim w = CType(f, CrimeWizard)
+                                                         w.cboDateTime.SelectedItem = "EarliestDate$"
+                                                         w.dtpStartTime.Value = #1/1/2026#
+                                                         w.dtpEndTime.Value = #1/1/2026#
+                                                         w.dtpStartDate.Value = #1/5/2026#
+                                                         w.dtpEndDate.Value = #1/9/2026#
+                                                         w.cboDays.SelectedItem = "1"
+                                                         w.trbTime.Value = w.trbTime.Minimum + 2 * 1440
+                                                         GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.trbTime, {EventArgs.Empty})
+                                                         seen.Add(w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
+                                                         w.cboSpeed.Text = "x10"
+                                                         Harness.Press(w, "Play")
+                                                         Harness.WaitFor(Function() w.btnPlay.Text = "Play")
+                                                         seen.Add("played:" & h.Shown("Incidents").Count)
+                                                         w.trbTime.Value = w.trbTime.Minimum + 1440
+                                                         GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.trbTime, {EventArgs.Empty})
+                                                         seen.Add(w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
+                                                         Harness.Press(w, "Finish")
+                                                     End Sub)
+        ' the slice of the 7th holds B (Tue 21:30) and C (Wed 08:00); that of the 6th holds A
+        Assert.Equal({"2:2", "played:4", "1:1"}, seen)
+        Assert.Null(h.Map.Overlays(0).Filter)
+    End Sub
+
+    <Fact>
+    Public Sub ChartPathBuildsTheFilterAndChartsThePickedOverlay()
+        Dim h = Incidents()
+        Dim counted As String = ""
+        h.Click("Crime Analysis Wizard/Periodic Chart...",
+                Sub(f)
+                    Dim w = CType(f, CrimeWizard)
+                    w.btnBuild.PerformClick()
+                    counted = w.rtbFormula.Text
+                    w.btnFilteredOverlay.PerformClick()
+                    w.btnCount.PerformClick()
+                    counted &= " " & w.lblItems.Text & " " & w.lsPeriodicOverlays.Text
+                    Harness.Press(w, "Next >")
+                    w.cboDateTimeC.SelectedItem = "EarliestTime@"
+                    Harness.Press(w, "Next >")
+                    Harness.Press(w, "Next >")
+                    Harness.Press(w, "Finish")
+                End Sub,
+                Sub(f)
+                    Dim q = CType(f, QueryBuild)
+                    Dim pick = Sub(formula As String, value As String)
+                                   q.lstColumns.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = formula).Selected = True
+                                   Harness.Raise(q.lstColumns, "OnClick")
+                                   q.btnAddColumn.PerformClick()
+                                   q.lvwValues.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = value).Selected = True
+                                   Harness.Raise(q.lvwValues, "OnClick")
+                                   q.btnAddValue.PerformClick()
+                               End Sub
+                    q.cboTest1.SelectedItem = "Equals"
+                    pick("Crime$", "Burglary")
+                    q.optAnd.PerformClick()
+                    q.cboTest2.SelectedItem = "Greater Than"
+                    pick("Beat&", "1")
+                    Harness.Press(q, "Apply")
+                    Harness.Press(q, "Close")
+                End Sub)
+        Assert.Equal("Crime$ = ""Burglary"" And Beat& > 1 2 items Copy of Incidents", counted)
+        ' B (Tue 21:30) and D (Sun 18:00) pass; the chart counts them on the filtered copy
+        Assert.Equal(2, h.App.Documents.Count)
+        Dim chart As New MapModeller(h.App, h.App.Documents(1))
+        chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=22 and Day$='TUESDAY'")
+        Assert.Equal(1, chart.GetFlt(0, 0, "Incidents#"))
+        chart.OpenFormulaItem(chart.GetInt(5, 1, "_nDataset&"), "TimeSlot&=0 and Day$='SUNDAY'")
+        Assert.Equal(1, chart.GetFlt(0, 0, "Incidents#"))
+        chart.OpenFormulaItem(chart.GetInt(5, 1, "_nDataset&"), "TimeSlot&=0 and Day$='MONDAY'")
+        Assert.Equal(0, chart.GetFlt(0, 0, "Incidents#"))
+    End Sub
+
+    <Fact>
+    Public Sub AoristicChartIsMadeAtFinish()
+        Dim h = Incidents()
+        h.Click("Crime Analysis Wizard/Periodic Chart...", Sub(f)
+                                                               Dim w = CType(f, CrimeWizard)
+                                                               w.rtbFormula.Text = "Crime$ = 'Theft'"
+                                                               Harness.Press(w, "Next >")
+                                                               w.optAoristic.Checked = True
+                                                               w.chkTimeSpan24.Checked = True
+                                                               w.cboEarliestC.SelectedItem = "Earliest#"
+                                                               w.cboLatestC.SelectedItem = "Latest#"
+                                                               Harness.Press(w, "Next >")
+                                                               Assert.Single(h.App.Documents)
+                                                               Harness.Press(w, "Next >")
+                                                               Harness.Press(w, "Finish")
+                                                           End Sub)
+        ' C, Wed 08:00-09:00, spreads over 08:00 and 09:00 a half each
+        Dim chart As New MapModeller(h.App, h.App.Documents(1))
+        chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=9 and Day$='WEDNESDAY'")
+        Assert.Equal(0.5, chart.GetFlt(0, 0, "Incidents#"))
+    End Sub
+
+    <Fact>
+    Public Sub HotspotPathFromTheAnalysisTypeMakesTheHotspotsOverlay()
+        Dim h = Incidents()
+        h.Click("Crime Analysis Wizard/Choose Analysis...", Sub(f)
+                                                                Dim w = CType(f, CrimeWizard)
+                                                                w.lvAnalysisType.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Hotspot").Selected = True
+                                                                Harness.Press(w, "Next >")
+                                                                w.rtbFormula.Text = "Crime$ = 'Burglary'"
+                                                                Harness.Press(w, "Next >")
+                                                                w.txtCellSize.Text = "32"
+                                                                Harness.Press(w, "Next >")
+                                                                Harness.Press(w, "Finish")
+                                                            End Sub)
+        ' A (0,0), B (10,0), D (64,64) in 32-unit cells
+        Assert.Equal("2 0;0 1", h.Overlay("Hotspots").Dataset.Items.Single().GetValue("_cells$"))
+        Assert.Equal("Hotspot", h.Overlay("Hotspots").Themes.Single().Name)
+    End Sub
+
+    <Fact>
+    Public Sub HotspotButtonStartsOnTheFilterPageAndMakesATin()
+        Dim h = Incidents()
+        h.Click("Crime Analysis Wizard/Hotspots...", Sub(f)
+                                                         Dim w = CType(f, CrimeWizard)
+                                                         Harness.Press(w, "Next >")
+                                                         w.optTIN.Checked = True
+                                                         w.cboIterations.SelectedItem = "Low"
+                                                         Harness.Press(w, "Next >")
+                                                         Harness.Press(w, "Finish")
+                                                     End Sub)
+        Assert.Equal("Tin", h.Overlay("Hotspots").Dataset.Items.Single().GetValue("_class$"))
+    End Sub
+
+End Class
