@@ -100,6 +100,10 @@ Public Class Harness
             start()
         Finally
             RemoveHandler Application.Idle, idle
+            ' A closed dialog's finalizer fails under Mono at exit when its owner went first.
+            For Each f In seen
+                f.Dispose()
+            Next
         End Try
         Assert.Empty(queue)
     End Sub
