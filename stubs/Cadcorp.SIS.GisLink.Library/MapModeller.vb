@@ -29,12 +29,6 @@ Namespace Cadcorp.SIS.GisLink.Library
             mAppProps.Props("_ExecError&") = 0
         End Sub
 
-        Public ReadOnly Property Document As SisDocument
-            Get
-                Return mDoc
-            End Get
-        End Property
-
         Public Sub Dispose() Implements IDisposable.Dispose
             mCursors.Clear()
         End Sub

@@ -59,6 +59,7 @@ Public Class Host
 
     Private Sub ShowDocuments()
         mText.Text = DocumentsText().Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+        mText.Select(0, 0)
     End Sub
 
     ''' <summary>Opens each file as an overlay of a new map document.</summary>
@@ -70,9 +71,15 @@ Public Class Host
         Return map
     End Function
 
-    ''' <summary>Constructs the GisLinkProgram class of each add-in below the Addins folder.</summary>
+    ''' <summary>Constructs the GisLinkProgram class of each add-in below the Addins folder. An add-in's
+    ''' own libraries are found beside it.</summary>
     Public Shared Sub LoadAddIns(ByVal app As SisApplication, ByVal folder As String)
         If Not Directory.Exists(folder) Then Return
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve,
+            Function(sender, e)
+                Dim file = Directory.GetFiles(folder, New AssemblyName(e.Name).Name & ".dll", SearchOption.AllDirectories).FirstOrDefault()
+                Return If(file Is Nothing, Nothing, Assembly.LoadFrom(file))
+            End Function
         For Each dll In Directory.GetFiles(folder, "*.dll", SearchOption.AllDirectories)
             Dim types As Type()
             Try
