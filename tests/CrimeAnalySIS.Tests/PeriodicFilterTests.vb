@@ -140,4 +140,20 @@ Public Class PeriodicFilterTests
         Assert.Null(h.Map.Overlays(0).Filter)
     End Sub
 
+    <Fact>
+    Public Sub AColumnsValuesAreListedWithTheirDatesAndPast256AsTypicalValues()
+        Dim h As New Harness(Enumerable.Range(1, 300).Select(Function(n) {"1", "1", "Theft", n.ToString(), "2026-01-05 12:00", "2026-01-05 13:00"}).ToArray())
+        Dim listed As New List(Of String)
+        h.Click("Periodic and Hotspots...", Sub(f)
+                                                 Dim p = CType(f, fclsPeriodic)
+                                                 PickColumn(p, "Earliest#")
+                                                 Dim item = p.lvwValues.Items(0)
+                                                 listed.Add(item.Text & " " & item.SubItems(1).Text & " " & p.lblValuesCaption.Text)
+                                                 PickColumn(p, "Beat&")
+                                                 listed.Add(p.lvwValues.Items(0).Text & "," & p.lvwValues.Items(1).Text & " " & p.lvwValues.Items.Count & " " & p.lblValuesCaption.Text)
+                                                 f.Close()
+                                             End Sub)
+        Assert.Equal({"46027.5 05/01/2026 12:00:00 0 values", " Over 256 values, Typical values listed 258 299 values"}, listed)
+    End Sub
+
 End Class

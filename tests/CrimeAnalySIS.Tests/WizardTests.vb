@@ -173,4 +173,35 @@ Public Class WizardTests
         Assert.Equal("Tin", h.Overlay("Hotspots").Dataset.Items.Single().GetValue("_class$"))
     End Sub
 
+    <Fact>
+    Public Sub FilterPageSavesRecallsFiltersAndSelectsOnThePickedOverlay()
+        Dim h = Incidents()
+        Dim seen As New List(Of String)
+        h.Click("Crime Analysis Wizard/Periodic Chart...",
+                Sub(f)
+                    Dim w = CType(f, CrimeWizard)
+                    w.rtbFormula.Text = "Beat& = 2"
+                    w.btnFilter.PerformClick()
+                    Harness.Raise(w.lsPeriodicOverlays, "OnSelectedIndexChanged")
+                    seen.Add(h.Shown("Incidents").Count & " " & w.btnRemoveFilter.Enabled)
+                    w.btnRemoveFilter.PerformClick()
+                    w.btnSelect.PerformClick()
+                    seen.Add(h.Shown("Incidents").Count & " " & h.Map.Selection.Count & " " & w.optSelection.Enabled)
+                    w.btnSave.PerformClick()
+                    w.rtbFormula.Text = "Beat& = 3"
+                    w.btnRecall.PerformClick()
+                    seen.Add(w.rtbFormula.Text)
+                    Harness.Press(w, "Cancel")
+                End Sub,
+                Sub(save)
+                    CType(save, SaveFilter).cboFilters.Text = "Beat 2"
+                    Harness.Press(save, "OK")
+                End Sub,
+                Sub(recall)
+                    CType(recall, RecallFilter).cboFilters.SelectedItem = "Beat 2"
+                    Harness.Press(recall, "OK")
+                End Sub)
+        Assert.Equal({"2 True", "4 2 True", "Beat& = 2"}, seen)
+    End Sub
+
 End Class
