@@ -84,42 +84,40 @@ Namespace Divelements.WizardFramework
         End Property
     End Class
 
-    ''' <summary>A page that shows its IntroductionText.</summary>
-    Public Class IntroductionPage
+    ''' <summary>A page that shows a text: IntroductionText on the first page, FinishText on the last.</summary>
+    Public MustInherit Class TextPage
         Inherits WizardPageBase
 
-        Private ReadOnly mLabel As New Label With {.Dock = DockStyle.Fill}
+        Protected ReadOnly TextLabel As New Label With {.Dock = DockStyle.Fill}
 
         Public Sub New()
-            Controls.Add(mLabel)
+            Controls.Add(TextLabel)
         End Sub
+    End Class
+
+    Public Class IntroductionPage
+        Inherits TextPage
 
         Public Property IntroductionText As String
             Get
-                Return mLabel.Text
+                Return TextLabel.Text
             End Get
             Set(ByVal value As String)
-                mLabel.Text = value
+                TextLabel.Text = value
             End Set
         End Property
     End Class
 
-    ''' <summary>The last page: it shows its FinishText, and Next becomes Finish there.</summary>
+    ''' <summary>The last page: Next becomes Finish there.</summary>
     Public Class FinishPage
-        Inherits WizardPageBase
-
-        Private ReadOnly mLabel As New Label With {.Dock = DockStyle.Fill}
-
-        Public Sub New()
-            Controls.Add(mLabel)
-        End Sub
+        Inherits TextPage
 
         Public Property FinishText As String
             Get
-                Return mLabel.Text
+                Return TextLabel.Text
             End Get
             Set(ByVal value As String)
-                mLabel.Text = value
+                TextLabel.Text = value
             End Set
         End Property
     End Class

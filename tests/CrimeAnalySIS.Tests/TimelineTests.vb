@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>Temporal → Timeline...: playing the incidents back slice by slice.</summary>
 Public Class TimelineTests
 
@@ -26,7 +24,7 @@ Public Class TimelineTests
 
     Private Shared Sub MoveTo(ByVal t As Timeline, ByVal slice As Integer)
         t.trbTime.Value = t.trbTime.Minimum + slice * 1440
-        GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t.trbTime, {EventArgs.Empty})
+        Harness.Raise(t.trbTime, "OnScroll")
     End Sub
 
     <Theory>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>The crime analysis wizard, from its ribbon button's sub-items.</summary>
 Public Class WizardTests
 
@@ -55,14 +53,14 @@ Public Class WizardTests
                                                          w.dtpEndDate.Value = #1/9/2026#
                                                          w.cboDays.SelectedItem = "1"
                                                          w.trbTime.Value = w.trbTime.Minimum + 2 * 1440
-                                                         GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.trbTime, {EventArgs.Empty})
+                                                         Harness.Raise(w.trbTime, "OnScroll")
                                                          seen.Add(w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
                                                          w.cboSpeed.Text = "x10"
                                                          Harness.Press(w, "Play")
                                                          Harness.WaitFor(Function() w.btnPlay.Text = "Play")
                                                          seen.Add("played:" & h.Shown("Incidents").Count)
                                                          w.trbTime.Value = w.trbTime.Minimum + 1440
-                                                         GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.trbTime, {EventArgs.Empty})
+                                                         Harness.Raise(w.trbTime, "OnScroll")
                                                          seen.Add(w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
                                                          Harness.Press(w, "Finish")
                                                      End Sub)

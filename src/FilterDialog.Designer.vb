@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class SaveFilter
+Partial Class FilterDialog
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -28,7 +28,7 @@ Partial Class SaveFilter
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 15)
         Me.Label1.Name = "Label1"
-        Me.Label1.Text = "Save the filter as:"
+        Me.Label1.Text = "Filter:"
         '
         'cboFilters
         '
@@ -54,7 +54,7 @@ Partial Class SaveFilter
         Me.btnCancel.TabIndex = 2
         Me.btnCancel.Text = "Cancel"
         '
-        'SaveFilter
+        'FilterDialog
         '
         Me.AcceptButton = Me.btnOK
         Me.CancelButton = Me.btnCancel
@@ -66,9 +66,9 @@ Partial Class SaveFilter
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "SaveFilter"
+        Me.Name = "FilterDialog"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Save Filter"
+        Me.Text = "Filter"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
