@@ -36,10 +36,13 @@ Public Class ChartTests
         Return Math.Round(CDbl(h.Overlay(overlay).Dataset.Items.Single(Function(i) f.Passes(i)).GetValue(name)), 4)
     End Function
 
-    <Fact>
-    Public Sub WeeklyChartCountsIncidentsByWeekdayAndHourAndReportsTheMissingDate()
+    <Theory>
+    <InlineData("EarliestTime@")>
+    <InlineData("EarliestDate$")>
+    <InlineData("Earliest#")>
+    Public Sub WeeklyChartCountsIncidentsByWeekdayAndHourAndReportsTheMissingDate(ByVal column As String)
         Dim h = Incidents()
-        Chart(h, "", "Weekly", Sub(t) t.cboDateTime.SelectedItem = "EarliestTime@")
+        Chart(h, "", "Weekly", Sub(t) t.cboDateTime.SelectedItem = column)
         Assert.Equal(2, h.App.Documents.Count)
         Assert.Equal({"Frame", "Days", "Times", "Hours"}, h.App.Documents(1).Overlays.Select(Function(o) o.Name))
         Assert.Equal("Weekly", h.Overlay("Frame").Dataset.Items.Single().GetValue("_text$"))
