@@ -139,6 +139,7 @@ Namespace Divelements.WizardFramework
         Public Event Cancel As EventHandler
 
         Public Sub New()
+            Dock = DockStyle.Fill
             mBanner.Controls.AddRange(New Control() {mTitle, mDescription, mBannerImage})
             mButtons.Controls.AddRange(New Control() {mBack, mNext, mCancel})
             Controls.Add(mBanner)
