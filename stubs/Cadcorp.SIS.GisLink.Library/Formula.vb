@@ -10,6 +10,8 @@ Namespace Cadcorp.SIS.GisLink.Library
 
     Public Class SisFormula
         Public ReadOnly Text As String
+        ''' <summary>A plain property name, such as When@, whose value Evaluate returns as it is.</summary>
+        Private ReadOnly mPropertyName As String
         Private ReadOnly mExpression As Expression
         Private mItem As SisItem
 
@@ -19,17 +21,11 @@ Namespace Cadcorp.SIS.GisLink.Library
             If formula Is Nothing OrElse formula.Trim() = "" Then Throw New ArgumentException("Empty formula")
             mExpression = New Expression(Translate(formula), CultureInfo.InvariantCulture)
             If mExpression.HasErrors() Then Throw New ArgumentException("Invalid formula: " & formula)
+            If Regex.IsMatch(formula.Trim(), "^\w+[$&#@]$") Then mPropertyName = formula.Trim()
             AddHandler mExpression.EvaluateParameter, AddressOf OnParameter
             AddHandler mExpression.EvaluateFunction, AddressOf OnFunction
         End Sub
 
-        ''' <summary>A plain property name, such as When@, whose value Evaluate returns as it is.</summary>
-        Public ReadOnly Property PropertyName As String
-            Get
-                Dim m = Regex.Match(Text.Trim(), "^\w+[$&#@]$")
-                Return If(m.Success, m.Value, Nothing)
-            End Get
-        End Property
 
         ''' <summary>Double quotes become single ones, property names become [name], and a date text
         ''' compared with a date property becomes the date's number.</summary>
@@ -123,7 +119,7 @@ Namespace Cadcorp.SIS.GisLink.Library
 
         ''' <summary>The formula's value on an item; a plain property name gives the value as it is.</summary>
         Public Function Evaluate(ByVal item As SisItem) As Object
-            If PropertyName IsNot Nothing Then Return item.GetValue(PropertyName)
+            If mPropertyName IsNot Nothing Then Return item.GetValue(mPropertyName)
             mItem = item
             Return mExpression.Evaluate()
         End Function
