@@ -126,10 +126,14 @@ Namespace Cadcorp.SIS.GisLink.Library
 
     Public Class SisFilter
         Public ReadOnly Name, FilterClass, Formula As String
+        ''' <summary>The formula parsed once; an empty or malformed one is refused here.</summary>
+        Public ReadOnly Parsed As SisFormula
+
         Public Sub New(ByVal name As String, ByVal filterClass As String, ByVal formula As String)
             Me.Name = name
             Me.FilterClass = filterClass
             Me.Formula = formula
+            Parsed = New SisFormula(formula)
         End Sub
     End Class
 
@@ -236,8 +240,7 @@ Namespace Cadcorp.SIS.GisLink.Library
         ''' <summary>The items that an overlay shows: its dataset's items that pass its filter.</summary>
         Public Function Shown(ByVal ov As SisOverlay) As List(Of SisItem)
             If ov.Filter Is Nothing Then Return ov.Dataset.Items.ToList()
-            Dim formula As New SisFormula(ov.Filter.Formula)
-            Return ov.Dataset.Items.Where(Function(i) formula.Passes(i)).ToList()
+            Return ov.Dataset.Items.Where(Function(i) ov.Filter.Parsed.Passes(i)).ToList()
         End Function
 
         Private Shared Function ThemeText(ByVal t As SisTheme) As String
@@ -254,13 +257,14 @@ Namespace Cadcorp.SIS.GisLink.Library
             Dim sb As New StringBuilder
             For o = 0 To Overlays.Count - 1
                 Dim ov = Overlays(o)
-                sb.AppendLine("Overlay " & o & " '" & ov.Name & "': " & Shown(ov).Count & " of " & ov.Dataset.Items.Count & " items shown" &
+                Dim items = Shown(ov)
+                sb.AppendLine("Overlay " & o & " '" & ov.Name & "': " & items.Count & " of " & ov.Dataset.Items.Count & " items shown" &
                               If(ov.Filter Is Nothing, "", ", filter " & ov.Filter.Name & " = " & ov.Filter.Formula))
                 If ov.Props.ContainsKey("_notes$") Then sb.AppendLine("  notes: " & CStr(ov.Props("_notes$")).Replace(vbCrLf, " / ").Replace(vbLf, " / "))
                 For Each t In ov.Themes
                     sb.Append(ThemeText(t))
                 Next
-                For Each item In Shown(ov)
+                For Each item In items
                     sb.AppendLine("  (" & Format(item.X) & ", " & Format(item.Y) & ") " & item.PropsText())
                 Next
             Next

@@ -143,7 +143,7 @@ Namespace Cadcorp.SIS.GisLink.Library
         Private Function Scan(ByVal list As String, ByVal items As IEnumerable(Of SisItem), ByVal filter As String) As Integer
             Dim kept = items.ToList()
             If filter <> "" Then
-                Dim f = New SisFormula(FilterOf(filter).Formula)
+                Dim f = FilterOf(filter).Parsed
                 kept = kept.Where(Function(i) f.Passes(i)).ToList()
             End If
             mDoc.Lists(list) = kept
@@ -281,7 +281,6 @@ Namespace Cadcorp.SIS.GisLink.Library
         End Function
 
         Public Sub CreatePropertyFilter(ByVal name As String, ByVal formula As String)
-            Dim check As New SisFormula(formula)
             mDoc.Filters(name) = New SisFilter(name, "Property", formula)
         End Sub
 
@@ -301,7 +300,7 @@ Namespace Cadcorp.SIS.GisLink.Library
         Public Sub GetOverlayFilter(ByVal overlay As Integer, ByVal name As String)
             Dim f = Me.Overlay(overlay).Filter
             mAppProps.Props("_ExecError&") = If(f Is Nothing, 1, 0)
-            If f IsNot Nothing Then mDoc.Filters(name) = New SisFilter(name, f.FilterClass, f.Formula)
+            If f IsNot Nothing Then mDoc.Filters(name) = f
         End Sub
 
 #End Region
