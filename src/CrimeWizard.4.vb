@@ -523,11 +523,12 @@ Partial Public Class CrimeWizard
     End Sub
 
     Private Sub dtpStartTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpStartTime.ValueChanged
-
+        ' The designer sets the time before the form is made, and Load builds the bar then.
+        If Created Then UpdateDateTime()
     End Sub
 
     Private Sub dtpEndTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpEndTime.ValueChanged
-
+        If Created Then UpdateDateTime()
     End Sub
 
     Private Sub dtpIncrement_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -626,9 +627,9 @@ Partial Public Class CrimeWizard
         ' begin with a positive number, or the division gives Infinity and CInt throws.
         iInterval = CInt(3000 / Val(cboSpeed.Text.Replace("x", "")))
         Timer1.Interval = iInterval
-        ' The first tick moves one slice past the start, which is where both branches below reset
+        ' The first tick shows the slice at the start, which is where both branches below reset
         ' the slider.
-        iPlaySteps = 1
+        iPlaySteps = 0
 
         If btnPlay.Text = "Play" Then
             Timer1.Enabled = True
@@ -650,10 +651,9 @@ Partial Public Class CrimeWizard
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim iOverlay As Integer
 
-        ' Playback stops before any step that would reach Maximum, so the last slice shown lies
-        ' strictly below it.
-        If trbTime.Minimum + trbTime.TickFrequency * iPlaySteps < trbTime.Maximum Then
-            trbTime.Value = trbTime.Minimum + trbTime.TickFrequency * iPlaySteps
+        ' Playback steps from Minimum and ends with the slice at Maximum.
+        If trbTime.Minimum + trbTime.TickFrequency * (iPlaySteps - 1) < trbTime.Maximum Then
+            trbTime.Value = Math.Min(trbTime.Minimum + trbTime.TickFrequency * iPlaySteps, trbTime.Maximum)
             iPlaySteps = iPlaySteps + 1
             UpdateMap()
         Else

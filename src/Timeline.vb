@@ -79,11 +79,12 @@ Public Class Timeline
     End Sub
 
     Private Sub dtpStartTime_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpStartTime.ValueChanged
-
+        ' The designer sets the time before the form is made, and Load builds the bar then.
+        If Created Then UpdateDateTime()
     End Sub
 
     Private Sub dtpEndTime_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpEndTime.ValueChanged
-
+        If Created Then UpdateDateTime()
     End Sub
 
     Private Sub dtpIncrement_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -161,9 +162,9 @@ Public Class Timeline
 
         ' The interval is 3000 ms divided by the speed, e.g. x4 gives 750 ms.
         Me.Timer1.Interval = 3000 / Val(Me.cboSpeed.Text.Replace("x", ""))
-        ' Every click, for Play or Stop, resets the step count so the next run starts one
-        ' increment after Minimum.
-        iPlaySteps = 1
+        ' Every click, for Play or Stop, resets the step count so the next run's first tick
+        ' shows the slice at Minimum.
+        iPlaySteps = 0
         If btnPlay.Text = "Play" Then
             Timer1.Enabled = True
             btnPlay.Text = "Stop"
@@ -178,10 +179,10 @@ Public Class Timeline
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        ' Playback stops at the last step strictly below Maximum. It then clears the overlay
-        ' filter so every feature shows again.
-        If trbTime.Minimum + trbTime.TickFrequency * iPlaySteps < trbTime.Maximum Then
-            trbTime.Value = trbTime.Minimum + trbTime.TickFrequency * iPlaySteps
+        ' Playback steps from Minimum and ends with the slice at Maximum. It then clears the
+        ' overlay filter so every feature shows again.
+        If trbTime.Minimum + trbTime.TickFrequency * (iPlaySteps - 1) < trbTime.Maximum Then
+            trbTime.Value = Math.Min(trbTime.Minimum + trbTime.TickFrequency * iPlaySteps, trbTime.Maximum)
             iPlaySteps += 1
             UpdateMap()
         Else

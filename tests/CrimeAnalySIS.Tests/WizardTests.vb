@@ -49,23 +49,21 @@ Public Class WizardTests
                                                          w.cboDateTime.SelectedItem = "EarliestDate$"
                                                          w.dtpStartTime.Value = #1/1/2026#
                                                          w.dtpEndTime.Value = #1/1/2026#
-                                                         w.dtpStartDate.Value = #1/5/2026#
-                                                         w.dtpEndDate.Value = #1/9/2026#
+                                                         w.dtpStartDate.Value = #1/6/2026#
+                                                         w.dtpEndDate.Value = #1/7/2026#
                                                          w.cboDays.SelectedItem = "1"
-                                                         w.trbTime.Value = w.trbTime.Minimum + 2 * 1440
-                                                         Harness.Raise(w.trbTime, "OnScroll")
-                                                         seen.Add(w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
                                                          w.cboSpeed.Text = "x10"
+                                                         AddHandler w.Timer1.Tick, Sub() seen.Add("tick " & w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
                                                          Harness.Press(w, "Play")
                                                          Harness.WaitFor(Function() w.btnPlay.Text = "Play")
-                                                         seen.Add("played:" & h.Shown("Incidents").Count)
-                                                         w.trbTime.Value = w.trbTime.Minimum + 1440
+                                                         w.dtpStartTime.Value = #1/1/2026 6:00:00 PM#
                                                          Harness.Raise(w.trbTime, "OnScroll")
-                                                         seen.Add(w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
+                                                         seen.Add(w.lblCurrent.Text & " " & w.lblIndex.Text & ":" & h.Shown("Incidents").Count)
                                                          Harness.Press(w, "Finish")
                                                      End Sub)
-        ' the slice of the 7th holds B (Tue 21:30) and C (Wed 08:00); that of the 6th holds A
-        Assert.Equal({"2:2", "played:4", "1:1"}, seen)
+        ' the slice of the 6th holds A (Mon 20:00), that of the 7th B (Tue 21:30) and C (Wed 08:00);
+        ' from 18:00 the first slice holds B alone
+        Assert.Equal({"tick 0:1", "tick 1:2", "tick 0:4", "06/01/2026 18:00:00 0:1"}, seen)
         Assert.Null(h.Map.Overlays(0).Filter)
     End Sub
 
