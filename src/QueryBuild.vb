@@ -90,7 +90,7 @@ Public Class QueryBuild
         ' Sorting compares strings, so numbers sort as text: {"9", "10", "9"} becomes {"10", "9"}.
         Dim sUniqueArray As String() = GetUniqueArray(sArray, True)
         ' This is an upper bound, not a count. For 3 unique values it is 2, and the caption below
-        ' shows that figure.
+        ' adds one to show 3.
         Dim up As Integer = sUniqueArray.GetUpperBound(0)
         ' Numbers above this date's OA serial, 29221, are treated as date serials and get an "As
         ' Date" entry.
@@ -146,7 +146,7 @@ Public Class QueryBuild
 
         btnAddColumn.Enabled = True
         btnAddValue.Enabled = False
-        lblValuesCaption.Text = up & " values"
+        lblValuesCaption.Text = (up + 1) & " values"
         txtCol1.Tag = lstColumns.SelectedItems.Item(0).Tag
         txtCol2.Tag = lstColumns.SelectedItems.Item(0).Tag
         Me.Cursor = Cursors.Default
@@ -372,10 +372,8 @@ Public Class QueryBuild
         If txtVal22.BackColor = Color.AliceBlue Then
             If sCol1.EndsWith("$") Then
                 If sCol1.Contains("Date") Then
-                    txtVal2.Text = "Round(CvDate(Val(Mid(" & sCol1 & ", 7,4)), " & _
-                    "Val(Mid(" & sCol1 & ", 4, 2)), Val(Left(" & sCol1 & ", 2))," & _
-                    "Val(Mid(" & sCol1 & ", 12, 2)),Val(Mid(" & sCol1 & ", 15, 2))," & _
-                    "Val(Mid(" & sCol1 & ", 18, 2))),0)"
+                    ' The value's day number, as dtpInsertDate_ValueChanged writes a picked date.
+                    txtVal2.Text = "Round(" & Int(CDate(sVal).ToOADate) & ",0)"
                     txtVal22.Text = sVal
                 Else
                     ' Non-date text values are wrapped in double quotes for the formula.
@@ -397,10 +395,7 @@ Public Class QueryBuild
         End If
         If sCol1.EndsWith("$") Then
             If sCol1.Contains("Date") Then
-                txtVal1.Text = "Round(CvDate(Val(Mid(" & sCol1 & ", 7,4)), " & _
-                "Val(Mid(" & sCol1 & ", 4, 2)), Val(Left(" & sCol1 & ", 2))," & _
-                "Val(Mid(" & sCol1 & ", 12, 2)),Val(Mid(" & sCol1 & ", 15, 2))," & _
-                "Val(Mid(" & sCol1 & ", 18, 2))),0)"
+                txtVal1.Text = "Round(" & Int(CDate(sVal).ToOADate) & ",0)"
                 txtVal11.Text = sVal
             Else
                 txtVal1.Text = """" & sVal & """"

@@ -316,7 +316,7 @@ Public Class fclsPeriodic
 
             btnAddColumn.Enabled = True
             btnAddValue.Enabled = False
-            lblValuesCaption.Text = upper & " values"
+            lblValuesCaption.Text = (upper + 1) & " values"
             ' copy column formula to criteria box for this column
             txtCol1.Tag = lstColumns.SelectedItems(0).Tag
             txtCol2.Tag = lstColumns.SelectedItems(0).Tag
@@ -739,7 +739,8 @@ Public Class fclsPeriodic
 
             If strFormula.EndsWith("$") Then
                 If strFormula.Contains("Date") Then
-                    txtVal2.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),Val(Mid(" & strFormula & ", 12, 2)),Val(Mid(" & strFormula & ", 15, 2)),Val(Mid(" & strFormula & ", 18, 2))),0)"
+                    ' The value's day number, as dtpInsertDate_ValueChanged writes a picked date.
+                    txtVal2.Text = "Round(" & GetDateTime(strValue).Date.ToOADate.ToString() & ",0)"
                     txtVal22.Text = strValue
                 Else
                     ' Text values are wrapped in double quotes; numbers go in bare.
@@ -767,7 +768,7 @@ Public Class fclsPeriodic
 
             If strFormula.EndsWith("$") Then
                 If strFormula.Contains("Date") Then
-                    txtVal1.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),Val(Mid(" & strFormula & ", 12, 2)),Val(Mid(" & strFormula & ", 15, 2)),Val(Mid(" & strFormula & ", 18, 2))),0)"
+                    txtVal1.Text = "Round(" & GetDateTime(strValue).Date.ToOADate.ToString() & ",0)"
                     txtVal11.Text = strValue
                 Else
                     txtVal1.Text = Chr(34) & strValue & Chr(34)

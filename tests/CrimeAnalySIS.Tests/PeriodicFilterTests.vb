@@ -32,7 +32,7 @@ Public Class PeriodicFilterTests
         h.Click("Periodic and Hotspots...", Sub(f)
                                                  Dim p = CType(f, fclsPeriodic)
                                                  PickColumn(p, "Crime$")
-                                                 seen.Add(String.Join(",", p.lvwValues.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)))
+                                                 seen.Add(String.Join(",", p.lvwValues.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text)) & " " & p.lblValuesCaption.Text)
                                                  p.btnAddColumn.PerformClick()
                                                  PickValue(p, "Burglary")
                                                  p.btnAddValue.PerformClick()
@@ -53,7 +53,7 @@ Public Class PeriodicFilterTests
                                                  seen.Add(p.cboOverlays.Text & " " & p.cboOverlays.SelectedIndex)
                                                  f.Close()
                                              End Sub)
-        Assert.Equal({"Assault,Burglary,Theft", "Crime$ = ""Burglary"" And EarliestTime@ > ""07/01/2026""", "2 items",
+        Assert.Equal({"Assault,Burglary,Theft 3 values", "Crime$ = ""Burglary"" And EarliestTime@ > ""07/01/2026""", "2 items",
                       "filtered 2", "unfiltered 5", "selected 2,3 True", "Copy of Incidents 1"}, seen)
         Assert.Equal(2, h.Shown("Copy of Incidents").Count)
         Assert.Same(h.Map.Overlays(0).Dataset, h.Overlay("Copy of Incidents").Dataset)
@@ -74,6 +74,23 @@ Public Class PeriodicFilterTests
                                                  f.Close()
                                              End Sub)
         Assert.Equal("3 items", counted)
+    End Sub
+
+    <Fact>
+    Public Sub AValueOfATextDateColumnCountsTheIncidentsOfThatDay()
+        Dim h As New Harness({"1", "1", "Theft", "1", "2026-01-07 09:00", ""}, {"2", "1", "Theft", "1", "2026-01-07 10:00", ""}, {"3", "1", "Theft", "1", "2026-01-08 09:00", ""})
+        Dim seen As New List(Of String)
+        h.Click("Periodic and Hotspots...", Sub(f)
+                                                 Dim p = CType(f, fclsPeriodic)
+                                                 PickColumn(p, "EarliestDate$")
+                                                 p.btnAddColumn.PerformClick()
+                                                 PickValue(p, "07/01/2026 09:00:00")
+                                                 p.btnAddValue.PerformClick()
+                                                 seen.Add(p.txtVal11.Text)
+                                                 seen.Add(Count(p))
+                                                 f.Close()
+                                             End Sub)
+        Assert.Equal({"07/01/2026 09:00:00", "2 items"}, seen)
     End Sub
 
     <Fact>
@@ -153,7 +170,7 @@ Public Class PeriodicFilterTests
                                                  listed.Add(p.lvwValues.Items(0).Text & "," & p.lvwValues.Items(1).Text & " " & p.lvwValues.Items.Count & " " & p.lblValuesCaption.Text)
                                                  f.Close()
                                              End Sub)
-        Assert.Equal({"46027.5 05/01/2026 12:00:00 0 values", " Over 256 values, Typical values listed 258 299 values"}, listed)
+        Assert.Equal({"46027.5 05/01/2026 12:00:00 1 values", " Over 256 values, Typical values listed 258 300 values"}, listed)
     End Sub
 
 End Class

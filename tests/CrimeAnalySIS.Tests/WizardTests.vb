@@ -116,6 +116,34 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub QueryBuildValueOfATextDateColumnCountsTheIncidentsOfThatDay()
+        Dim h As New Harness({"1", "1", "Theft", "1", "2026-01-07 09:00", ""}, {"2", "1", "Theft", "1", "2026-01-07 10:00", ""}, {"3", "1", "Theft", "1", "2026-01-08 09:00", ""})
+        Dim seen As New List(Of String)
+        h.Click("Crime Analysis Wizard/Periodic Chart...",
+                Sub(f)
+                    Dim w = CType(f, CrimeWizard)
+                    w.btnBuild.PerformClick()
+                    w.btnCount.PerformClick()
+                    seen.Add(w.lblItems.Text)
+                    Harness.Press(w, "Cancel")
+                End Sub,
+                Sub(f)
+                    Dim q = CType(f, QueryBuild)
+                    q.lstColumns.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = "EarliestDate$").Selected = True
+                    Harness.Raise(q.lstColumns, "OnClick")
+                    seen.Add(q.lblValuesCaption.Text)
+                    q.cboTest1.SelectedItem = "Equals"
+                    q.btnAddColumn.PerformClick()
+                    q.lvwValues.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "07/01/2026 09:00:00").Selected = True
+                    Harness.Raise(q.lvwValues, "OnClick")
+                    q.btnAddValue.PerformClick()
+                    Harness.Press(q, "Apply")
+                    Harness.Press(q, "Close")
+                End Sub)
+        Assert.Equal({"3 values", "2 items"}, seen)
+    End Sub
+
+    <Fact>
     Public Sub AoristicChartIsMadeAtFinish()
         Dim h = Incidents()
         h.Click("Crime Analysis Wizard/Periodic Chart...", Sub(f)
