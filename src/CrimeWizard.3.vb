@@ -67,6 +67,8 @@ Partial Public Class CrimeWizard
 
         End Select
 
+        ' Medium is the hotspot page's default resolution.
+        cboIterations.SelectedIndex = 1
         PopulateOverlays()
 
     End Sub
@@ -236,6 +238,13 @@ Partial Public Class CrimeWizard
                 Me.Close()
         End Select
 
+    End Sub
+
+    ''' <summary>
+    ''' Resolution applies only to the TIN, as in the hotspot dialog.
+    ''' </summary>
+    Private Sub optScatterGrid_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optScatterGrid.CheckedChanged
+        cboIterations.Enabled = Not optScatterGrid.Checked
     End Sub
 
     Private Sub lbAoristicOverlays_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles lbAoristicOverlays.SelectedIndexChanged
@@ -424,7 +433,8 @@ Partial Public Class CrimeWizard
         Dim numItems As Integer
         numItems = SIS.GetListSize("Incidents")
         For j = 0 To numItems - 1
-            Dim probrat As Double
+            Dim probrat As Double = 0
+            Dim tsgt24 As Boolean = False
             SIS.OpenList("Incidents", j)
 
             Try
@@ -500,10 +510,12 @@ Partial Public Class CrimeWizard
 
                 If probrat > maxprob Then maxprob = probrat
                 TotalHrs = ts.TotalHours
+                tsgt24 = ts.TotalHours > 24
             Catch ex As Exception
                 ' Unreadable or unparsable dates give -1.
                 probrat = -1
             End Try
+            SIS.SetInt(0, 0, "bTimeSpan24&", tsgt24)
             ' A ratio above 1 is stored as -1, the same marker as a bad span, so the probability
             ' threshold keeps it.
             If probrat > 1 Then

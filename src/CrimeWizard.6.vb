@@ -217,7 +217,7 @@ Partial Public Class CrimeWizard
                 ' the 24-hour test.
                 s = odtMax.Subtract(odtMin)
 
-                If Me.chkTimeSpan24.Checked Then
+                If Me.CheckBox1.Checked Then
                     If s.TotalHours <= 24 Then
                         CalcPeriodicValues(dtmin, dtMax, ChartWeek, dValue)
                     End If

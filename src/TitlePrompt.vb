@@ -363,8 +363,8 @@ Public Class TitlePrompt
                 Dim dtEarliest As Date = Nothing
                 Dim dtLatest As Date = Nothing
 
-                Dim dEarliest As Double
-                Dim dLatest As Double
+                Dim dEarliest As Double = 0
+                Dim dLatest As Double = 0
 
                 'Got the earliest time slot
                 If sEarliestFieldname.EndsWith("@") Then
@@ -529,8 +529,8 @@ Public Class TitlePrompt
             .SetFlt(5, 1, "GPointScaleOverride#", 0)
             .SetStr(5, 1, "_name$", "Days")
             For i As Integer = 0 To 23
-                .SetStr(12, 0, "_description$", "Time_Slot_" & i.ToString)
-                .SetStr(12, 0, "_formula$", "Timeslot" & i.ToString & "#")
+                .SetStr(12, i, "_description$", "Time_Slot_" & i.ToString)
+                .SetStr(12, i, "_formula$", "Timeslot" & i.ToString & "#")
             Next
 
             .StoreSchema("Days")

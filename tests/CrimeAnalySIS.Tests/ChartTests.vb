@@ -52,6 +52,7 @@ Public Class ChartTests
         Assert.Equal(0, Cell(h, "Times", "TimeSlot&=21 and Day$='SUNDAY'", "Incidents#"))
         Assert.Equal(2, Cell(h, "Days", "Day$='MONDAY'", "Incidents#"))
         Assert.Equal(2, Cell(h, "Days", "Day$='MONDAY'", "Timeslot20#"))
+        Assert.Equal(Enumerable.Range(0, 24).Select(Function(n) "Timeslot" & n & "#"), h.Overlay("Days").Schema.Columns.Select(Function(c) CStr(c.GetValue("_formula$"))))
         Assert.Equal(2, Cell(h, "Hours", "TimeSlot&=21", "Incidents#"))
         Assert.Equal(0.2857, Cell(h, "Hours", "MeanTimeSlot&=21", "MeanIncidents#"))
         Assert.Equal({"Incidents per Hour", "Time Slots"}, h.Overlay("Times").Themes.Select(Function(t) t.Name))
@@ -138,6 +139,21 @@ Public Class ChartTests
         Aoristic(h, True, True)
         Assert.Equal(1, Cell(h, "Times", "TimeSlot&=21 and Day$='MONDAY'", "Incidents#"))
         Assert.Single(h.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub AMissingEarliestDateTakesItsOwnFallbackTimeNotThePreviousIncidents()
+        Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-05 20:00", "2026-01-05 21:00"}, {"2", "1", "Burglary", "1", "", "2026-01-06 15:00"})
+        Chart(h, "", "", Sub(t)
+                             t.optAoristic.Checked = True
+                             t.cboEarliest.SelectedItem = "EarliestTime@"
+                             t.cboLatest.SelectedItem = "LatestTime@"
+                             t.cboDateTime.SelectedItem = "Latest#"
+                             t.chkTimeSpan24.Checked = False
+                             t.chkSingleTime.Checked = True
+                         End Sub)
+        Assert.Equal(1, Cell(h, "Times", "TimeSlot&=16 and Day$='TUESDAY'", "Incidents#"))
+        Assert.Empty(h.Messages)
     End Sub
 
 End Class

@@ -41,6 +41,26 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub HourWindowPathRemovesSpansOverADayAndGivesNoShareWhereNoCaseFits()
+        ' A 20:00-23:00, B 20:00-22:00 (no case of the window 21-22 fits it), C 48 hours
+        Dim h As New Harness({"0", "0", "A", "1", "2026-01-05 20:00", "2026-01-05 23:00"},
+                             {"0", "0", "B", "1", "2026-01-06 20:00", "2026-01-06 22:00"},
+                             {"0", "0", "C", "1", "2026-01-07 20:00", "2026-01-09 20:00"})
+        h.Click("Crime Analysis Wizard/Aoristic...", Sub(f)
+                                                         Dim w = CType(f, CrimeWizard)
+                                                         w.cboEarliest.SelectedItem = "Earliest#"
+                                                         w.cboLatest.SelectedItem = "Latest#"
+                                                         w.chk1.Checked = True
+                                                         w.cboStartHour1.SelectedItem = "21:00"
+                                                         w.cboEndHour1.SelectedItem = "22:00"
+                                                         Harness.Press(w, "Next >")
+                                                         Harness.Press(w, "Finish")
+                                                         Harness.Press(w, "Cancel")
+                                                     End Sub)
+        Assert.Equal({0.3333, 0}, Probabilities(h, "Within Timespan 21:00 & 22:00"))
+    End Sub
+
+    <Fact>
     Public Sub TimelinePathPlaysTheSlicesAndItsFinishButtonRemovesTheFilter()
         Dim h = Incidents()
         Dim seen As New List(Of String)
@@ -148,10 +168,11 @@ Public Class WizardTests
         Dim h = Incidents()
         h.Click("Crime Analysis Wizard/Periodic Chart...", Sub(f)
                                                                Dim w = CType(f, CrimeWizard)
-                                                               w.rtbFormula.Text = "Crime$ = 'Theft'"
+                                                               w.rtbFormula.Text = "Crime$ = 'Theft' Or Beat& = 3"
                                                                Harness.Press(w, "Next >")
                                                                w.optAoristic.Checked = True
                                                                w.chkTimeSpan24.Checked = True
+                                                               w.CheckBox1.Checked = False
                                                                w.cboEarliestC.SelectedItem = "Earliest#"
                                                                w.cboLatestC.SelectedItem = "Latest#"
                                                                Harness.Press(w, "Next >")
@@ -159,10 +180,12 @@ Public Class WizardTests
                                                                Harness.Press(w, "Next >")
                                                                Harness.Press(w, "Finish")
                                                            End Sub)
-        ' C, Wed 08:00-09:00, spreads over 08:00 and 09:00 a half each
+        ' C, Wed 08:00-09:00, spreads over 08:00 and 09:00 a half each; D (Sun 18:00-Tue 06:00) stays, a 37th an hour, as the chart page's box is clear
         Dim chart As New MapModeller(h.App, h.App.Documents(1))
         chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=9 and Day$='WEDNESDAY'")
         Assert.Equal(0.5, chart.GetFlt(0, 0, "Incidents#"))
+        chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=13 and Day$='MONDAY'")
+        Assert.Equal(0.027027, chart.GetFlt(0, 0, "Incidents#"))
     End Sub
 
     <Fact>
@@ -184,17 +207,23 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub HotspotButtonStartsOnTheFilterPageAndMakesATin()
+    Public Sub HotspotButtonStartsOnTheFilterPageAndMakesATinAtMediumResolution()
         Dim h = Incidents()
+        Dim resolution As New List(Of Boolean)
         h.Click("Crime Analysis Wizard/Hotspots...", Sub(f)
                                                          Dim w = CType(f, CrimeWizard)
                                                          Harness.Press(w, "Next >")
+                                                         resolution.Add(w.cboIterations.Enabled)
                                                          w.optTIN.Checked = True
-                                                         w.cboIterations.SelectedItem = "Low"
+                                                         resolution.Add(w.cboIterations.Enabled)
                                                          Harness.Press(w, "Next >")
                                                          Harness.Press(w, "Finish")
                                                      End Sub)
-        Assert.Equal("Tin", h.Overlay("Hotspots").Dataset.Items.Single().GetValue("_class$"))
+        Assert.Equal({False, True}, resolution)
+        Dim tin = h.Overlay("Hotspots").Dataset.Items.Single()
+        Assert.Equal("Tin", tin.GetValue("_class$"))
+        ' Medium subdivides the 64 by 64 default twice
+        Assert.Equal(2 * 63 * 63 * 16, tin.GetValue("_nTriangles&"))
     End Sub
 
     <Fact>
