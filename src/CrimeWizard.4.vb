@@ -592,6 +592,8 @@ Partial Public Class CrimeWizard
         iOverlay = lbTimeOverlays.SelectedIndex
 
         sDateTime = cboDateTime.Text
+        ' With Days already at 0 the pickers rebuild nothing, so the bar is built once below.
+        cboDays.SelectedIndex = 0
 
         If sDateTime.EndsWith("$") Then
             dtpStartDate.Value = Date.Today

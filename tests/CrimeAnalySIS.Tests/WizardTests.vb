@@ -88,6 +88,22 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub TimelinePageBuildsTheBarFromANewlyPickedColumnAfterASliceLength()
+        Dim h = Incidents()
+        Dim bar As Integer() = Nothing
+        h.Click("Crime Analysis Wizard/Timeline...", Sub(f)
+                                                         Dim w = CType(f, CrimeWizard)
+                                                         w.cboDateTime.SelectedItem = "Earliest#"
+                                                         w.cboDays.SelectedItem = "1"
+                                                         w.cboDateTime.SelectedItem = "EarliestDate$"
+                                                         bar = {w.trbTime.Minimum, w.trbTime.Maximum, w.cboDays.SelectedIndex}
+                                                         Harness.Press(w, "Finish")
+                                                     End Sub)
+        Dim today = CInt(Date.Today.ToOADate) * 1440
+        Assert.Equal({today, today, 0}, bar)
+    End Sub
+
+    <Fact>
     Public Sub ChartPathBuildsTheFilterAndChartsThePickedOverlay()
         Dim h = Incidents()
         Dim counted As String = ""
