@@ -130,8 +130,7 @@ Public Class Temporal
             ' cboDay3's items, so SelectedIndex can index it directly.
             Dim daytimes(6) As Double
             Dim isoneDay As Boolean = False
-            ' If reading or parsing the dates fails, daytimes stays all zero and the row is
-            ' written with probability 0.
+            ' If reading or parsing the dates fails, the row is written with probability -1.
             Try
                 SIS.OpenList("Incidents", iRow)
                 Dim fEarliest, fLatest As Double
@@ -166,7 +165,7 @@ Public Class Temporal
 
                 ' A latest time before the earliest marks the row with -1.
                 If colTimeSpan.Ticks < 0 Then
-                    daytimes(nDayOfWeekEarliest) = -1
+                    daytimes(shtDay) = -1
                 ElseIf Int(fEarliest) = Int(fLatest) Then
                     ' Both ends on the same calendar day: that weekday gets the whole probability.
                     daytimes(nDayOfWeekEarliest) = 1
@@ -192,6 +191,7 @@ Public Class Temporal
                     isoneDay = False
                 End If
             Catch ex As Exception
+                daytimes(shtDay) = -1
             End Try
             ' VB converts True to -1 here, which is the value the No24 filter selects.
             SIS.SetInt(0, 0, "bTimeSpan24&", isoneDay)
@@ -303,7 +303,7 @@ Public Class Temporal
                     ' Same-day case: overlap of the incident with the window, divided by the
                     ' incident's length in hours. Example: incident 20:00 to 23:00 with window 21
                     ' to 22 gives 1/3; window 19 to 24 gives 1.
-                    If HoursBetween0and1 >= TimePartsEarliest And HoursBetween22and23 < TimePartsLatest Then
+                    If HoursBetween0and1 >= TimePartsEarliest And HoursBetween22and23 <= TimePartsLatest Then
                         HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
                     ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 >= TimePartsLatest Then
                         HoursInConst = 1
@@ -314,6 +314,12 @@ Public Class Temporal
                     ElseIf HoursBetween22and23 > TimePartsLatest And HoursBetween0and1 >= TimePartsEarliest Then
                         HoursInConst = (TimePartsLatest - HoursBetween0and1) / TimePartsDiff
                     End If
+                ElseIf TimePartsLatest >= TimePartsEarliest Then
+                    ' The latest time of day is not before the earliest: each calendar day crossed
+                    ' adds one whole window, and the hours from the earliest to the latest time of
+                    ' day add their overlap with it. Example: Mon 18:00 to Tue 20:00 with window 19
+                    ' to 20 gives (1 + 1) / 26.
+                    HoursInConst = ((Int(fLatest) - Int(fEarliest)) * (HoursBetween22and23 - HoursBetween0and1) + Math.Max(0, Math.Min(HoursBetween22and23, TimePartsLatest) - Math.Max(HoursBetween0and1, TimePartsEarliest))) / TimePartsDiff
                 ElseIf iDayOfWeekEarliest = 0 Then
                     If HoursBetween22and23 <= TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
                         HoursInConst = 0
@@ -321,10 +327,12 @@ Public Class Temporal
                         HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
                     ElseIf HoursBetween22and23 < TimePartsLatest And HoursBetween0and1 >= 0 Then
                         HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 > TimePartsEarliest Then
+                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 > TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
                         HoursInConst = (HoursBetween22and23 - TimePartsEarliest) / TimePartsDiff
                     ElseIf HoursBetween0and1 < TimePartsLatest And HoursBetween22and23 > TimePartsEarliest Then
                         HoursInConst = (TimePartsLatest - HoursBetween0and1 + (HoursBetween22and23 - TimePartsEarliest)) / TimePartsDiff
+                    ElseIf HoursBetween0and1 < TimePartsLatest Then
+                        HoursInConst = (TimePartsLatest - HoursBetween0and1) / TimePartsDiff
                     End If
                 Else
                     If HoursBetween22and23 <= TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
@@ -333,10 +341,12 @@ Public Class Temporal
                         HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
                     ElseIf HoursBetween22and23 < TimePartsLatest And HoursBetween0and1 >= 0 Then
                         HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 > TimePartsEarliest Then
+                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 > TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
                         HoursInConst = (HoursBetween22and23 - TimePartsEarliest) / TimePartsDiff
                     ElseIf HoursBetween0and1 < TimePartsLatest And HoursBetween22and23 > TimePartsEarliest Then
                         HoursInConst = (TimePartsLatest - HoursBetween0and1 + (HoursBetween22and23 - TimePartsEarliest)) / TimePartsDiff
+                    ElseIf HoursBetween0and1 < TimePartsLatest Then
+                        HoursInConst = (TimePartsLatest - HoursBetween0and1) / TimePartsDiff
                     End If
                     ' Each counted whole day adds one full window's length on top of the partial
                     ' overlap found above. Example: window 21 to 22 with a 30 hour span adds 1/30
@@ -477,7 +487,8 @@ Public Class Temporal
                     End If
                     If HoursInConst < 0 Then HoursInConst = 0
                 Else
-                    HoursInConst = 0
+                    ' The whole range lies inside the incident's span.
+                    HoursInConst = deLatestDateTime.Subtract(deEarliestDateTime).TotalHours / colTimeSpan.TotalHours
                 End If
 
                 If colTimeSpan.TotalHours > 24 Then
@@ -557,7 +568,7 @@ Public Class Temporal
 
             If (fLatest > fEarliestDateTime And fLatest < fLatestDateTime) Or
                 (fEarliest > fEarliestDateTime And fEarliest < fLatestDateTime) Or
-                (fEarliest < fEarliestDateTime And fLatest > fLatestDateTime) Then
+                (fEarliest <= fEarliestDateTime And fLatest >= fLatestDateTime) Then
                 Dim fProbability As Double = Round(fHour / (fLatest - fEarliest), 8)
                 Dim fMidPoint As Double = Round((fEarliest + fLatest) / 2, 8)
                 If fProbability > highestProbability Then highestProbability = fProbability
@@ -669,7 +680,7 @@ Public Class Temporal
         SIS.SetInt(12, 0, "_bMapTip&", TRUE)
         ' String ($) columns are not given a FormatDate column.
         If cboLatest.Text.EndsWith("#") Or cboLatest.Text.EndsWith("&") Or cboLatest.Text.EndsWith("@") Then
-            SIS.InsertSchemaColumn("FormatDate(" & cboLatest.Text & ", '%A %d/%m/%Y %H:%M:')", 0)
+            SIS.InsertSchemaColumn("FormatDate(" & cboLatest.Text & ", '%A %d/%m/%Y %H:%M')", 0)
             SIS.SetStr(12, 0, "_description$", "Latest")
             SIS.SetInt(12, 0, "_bMapTip&", TRUE)
         End If
@@ -723,12 +734,12 @@ Public Class Temporal
                     SIS.SetStr(12, 0, "_description$", "NumericalDate")
                     SIS.SetInt(12, 0, "_type&", 5)
                     SIS.OpenOverlayCursor("CursorEarliest", nOverlay, formula, -1)
-                    Dim Earliest As Integer = Val(SIS.GetCursorFieldStatistics("CursorEarliest", 0).Split(vbCr)(2).Split(vbTab)(1))
+                    Dim Earliest As Integer = Int(Val(SIS.GetCursorFieldStatistics("CursorEarliest", 0).Split(vbCr)(2).Split(vbTab)(1)))
                     SIS.CloseCursor("CursorEarliest")
                     dtpEarliestDate.Value = Date.FromOADate(Earliest)
                 Else
                     SIS.OpenOverlayCursor("CursorEarliest", nOverlay, cboEarliest.Text, 0)
-                    Dim Earliest As Integer = Val(SIS.GetCursorFieldStatistics("CursorEarliest", 0).Split(vbCr)(2).Split(vbTab)(1))
+                    Dim Earliest As Integer = Int(Val(SIS.GetCursorFieldStatistics("CursorEarliest", 0).Split(vbCr)(2).Split(vbTab)(1)))
                     SIS.CloseCursor("CursorEarliest")
                     dtpEarliestDate.Value = Date.FromOADate(Earliest)
                 End If

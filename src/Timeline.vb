@@ -214,7 +214,7 @@ Public Class Timeline
             ' converted back to days. With a 1440-minute increment that is ±0.5 day. The lower
             ' bound is inclusive and the upper is exclusive, so neighbouring slices never share a
             ' feature.
-            cFilter = cFilter & " >= " & (idCurrent - iIncrement / 2) / 1440 & " And " & cFilter & " <" & (idCurrent + iIncrement / 2) / 1440
+            cFilter = cFilter & " >= " & ((idCurrent - iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture) & " And " & cFilter & " <" & ((idCurrent + iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture)
         ElseIf cFilter.EndsWith("@") Then 'Numerical dates
             Dim dStart As Date
             Dim dEnd As Date
@@ -226,7 +226,7 @@ Public Class Timeline
             ' Date.ToString format.
             cFilter = cFilter & " >= " & Chr(34) & dStart.ToString & Chr(34) & " And " & cFilter & " < " & Chr(34) & dEnd.ToString & Chr(34)
         Else 'Normal numerical fields
-            cFilter = cFilter & " >= " & (idCurrent - iIncrement / 2) / 1440 & " And " & cFilter & " <" & (idCurrent + iIncrement / 2) / 1440
+            cFilter = cFilter & " >= " & ((idCurrent - iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture) & " And " & cFilter & " <" & ((idCurrent + iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
         Try
             ' Filter errors are ignored, and the labels below are still updated.
@@ -274,8 +274,9 @@ Public Class Timeline
                 End If
 
                 astrStatistics = SIS.GetCursorFieldStatistics("CursorDateTime", 0).Split(Chr(13))
-                ' Assigning to Integer rounds to a whole day number, so the time of day is lost.
-                iMinimum = Val(astrStatistics(2).Split(Chr(9))(1))
+                ' Whole day numbers: Int keeps the first incident's day, and assigning to Integer
+                ' rounds the last one.
+                iMinimum = Int(Val(astrStatistics(2).Split(Chr(9))(1)))
                 iMaximum = Val(astrStatistics(3).Split(Chr(9))(1))
 
                 SIS.CloseCursor("CursorDateTime")

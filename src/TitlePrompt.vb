@@ -105,7 +105,7 @@ Public Class TitlePrompt
                 'Aoristic Values option
                 MissingVals = CreateAoristicPeriodic(sDateAtt, txtTitle.Text)
                 ' Lists only the counters that are nonzero. Records dropped by the 24-hour filter
-                ' or by an exception are not in any counter.
+                ' are not in any counter.
                 If Not MissingVals.IsEmpty Then
                     Dim sWarningMsg As New System.Text.StringBuilder("Some data values were missing and could not be added to the Periodic Chart - please check your data! The details are:" & vbCrLf & vbCrLf)
                     If MissingVals.mnNumMissingEarliestLatestVals > 0 Then sWarningMsg.Append(CStr(MissingVals.mnNumMissingEarliestLatestVals) & " record(s) with missing 'Earliest' and/or 'Latest' values" & vbCrLf & vbCrLf)
@@ -378,14 +378,14 @@ Public Class TitlePrompt
                     End If
                 ElseIf sEarliestFieldname.EndsWith("$") Then
                     Dim dtAsString As Date
-                    ' An empty or unparseable text value throws here. The Catch below swallows it,
-                    ' so the record is neither charted nor counted as missing.
+                    ' An empty or unparseable text value throws here. The Catch below counts the
+                    ' record as missing.
                     dtAsString = Date.Parse(sFieldValues(0))
                     dEarliest = dtAsString.ToOADate
                     dtEarliest = Date.FromOADate(dEarliest)
                 Else
                     ' Val returns 0 for empty or non-numeric text, giving OA day zero rather than
-                    ' Nothing. CalcPeriodicValues then treats the 0 as missing.
+                    ' Nothing. The check below treats the 0 as missing.
                     dEarliest = Val(sFieldValues(0))
                     dtEarliest = Date.FromOADate(dEarliest)
                 End If
@@ -410,6 +410,9 @@ Public Class TitlePrompt
 
                 'Got the single date/time column fallback value
                 Dim dFallback As Double = val(sFieldValues(2))
+                ' A text column holds the date as text, read as the Earliest and Latest ones are.
+                Dim dtFallback As Date
+                If sFallbackFieldname.EndsWith("$") AndAlso Date.TryParse(sFieldValues(2), dtFallback) Then dFallback = dtFallback.ToOADate
 
                 Dim tConsideredTimeSpan As TimeSpan = dtLatest.Subtract(dtEarliest)
 
@@ -420,7 +423,7 @@ Public Class TitlePrompt
                 If chkTimeSpan24.Checked = False Or (chkTimeSpan24.Checked = True And tConsideredTimeSpan.TotalHours <= 24) Then
                     'apply 24 hour filter OR TimeSpan is valid
                     'carry on
-                    If dtEarliest = Nothing Or dtLatest = Nothing Then
+                    If dEarliest = 0 Or dLatest = 0 Then
                         'at least one value missing
                         If bUseCustomFallbackVals = True Then
                             'fallback values are to be used
@@ -458,6 +461,7 @@ Public Class TitlePrompt
                     End If
                 End If
             Catch
+                rMissingVals.mnNumMissingEarliestLatestVals += 1
             End Try
             ' Kept outside the Try so the cursor still advances when a record throws. Moving it
             ' inside would reread the same record.
@@ -837,6 +841,7 @@ Public Class TitlePrompt
             ' Aoristic charts are built only on the hour grid, so the option is disabled for
             ' yearly charts.
             optAoristic.Enabled = False
+            optSingle.Checked = True
             cboEarliest.Enabled = False
             cboLatest.Enabled = False
             chkSingleTime.Enabled = False
@@ -884,16 +889,16 @@ Public Class TitlePrompt
 
             Dim iConsiderationPeriod As Double = dLatest - dEarliest
             Dim iIntendTimeWithinTimeslot As Integer = 0
-            'see if the earliest / latest occurred in same hour slot
+            'see if the earliest / latest occurred in same hour slot on different days
             'if so Number of hours in Consideration Time Period is reduced by 1 (to account for 
             'the fact that We will be assigning values to the latest time slot separately)
-            If dtEarliest.Hour = dtLatest.Hour Then
+            If dtEarliest.Hour = dtLatest.Hour And iConsiderationPeriod >= 1 Then
                 iIntendTimeWithinTimeslot = 1
             Else : iIntendTimeWithinTimeslot = 0
             End If
             'Calculate the Weighted Value for this latest offence
             'Weighted value = 1 / N where N is number of timeslots in the TimePeriod = (latest - earliest) * 24 
-            Dim dWeightedValue As Double = Math.Round(1 / (iConsiderationPeriod * (24 - iIntendTimeWithinTimeslot)), 6)
+            Dim dWeightedValue As Double = Math.Round(1 / (iConsiderationPeriod * 24 - iIntendTimeWithinTimeslot), 6)
 
             ' A span under one day touches at most two weekdays, which are told apart by DayOfWeek
             ' alone.

@@ -46,6 +46,28 @@ Public Class AoristicTests
     End Sub
 
     <Fact>
+    Public Sub HourWindowCountsTheWindowOnEveryDayThatTheSpanReaches()
+        ' F Mon 20:00-22:00; G Mon 18:00-Tue 22:30 (28.5 h); H nine days from midnight; I Tue 19:00-Wed 09:00; J Tue 22:00-Wed 10:00
+        Dim h As New Harness({"1", "1", "F", "1", "2026-03-02 20:00", "2026-03-02 22:00"},
+                             {"2", "1", "G", "1", "2026-03-02 18:00", "2026-03-03 22:30"},
+                             {"3", "1", "H", "1", "2026-03-01 00:00", "2026-03-10 00:00"},
+                             {"4", "1", "I", "1", "2026-03-03 19:00", "2026-03-04 09:00"},
+                             {"5", "1", "J", "1", "2026-03-03 22:00", "2026-03-04 10:00"})
+        Dim window = Function(first As String, last As String) CType(Sub(t As Temporal)
+                                                                         t.chk1.Checked = True
+                                                                         t.cboStartHour1.SelectedItem = first
+                                                                         t.cboEndHour1.SelectedItem = last
+                                                                     End Sub, Action(Of Temporal))
+        Process(h, "#", "All", False, window("21:00", "22:00"))
+        Dim p = Probabilities(h, "Within Timespan 21:00 & 22:00")
+        Assert.Equal({0.5, Math.Round(2 / 28.5, 4), Math.Round(9 / 216, 4)}, {p("F"), p("G"), p("H")})
+        ' I holds Tue 19:00-20:00 and Wed 08:00-09:00, J Wed 08:00-10:00
+        Process(h, "#", "All", False, window("08:00", "20:00"))
+        p = Probabilities(h, "Within Timespan 08:00 & 20:00")
+        Assert.Equal({Math.Round(2 / 14, 4), Math.Round(2 / 12, 4)}, {p("I"), p("J")})
+    End Sub
+
+    <Fact>
     Public Sub ThresholdAndTwentyFourHourOptionRemoveTheirIncidents()
         Dim h = Incidents()
         Dim window = Sub(t As Temporal)
@@ -84,6 +106,15 @@ Public Class AoristicTests
         Assert.StartsWith("Between Dates", overlay.Name)
         Assert.Equal(New Dictionary(Of String, Double) From {{"A", 0}, {"B", 0.625}, {"C", 0}, {"D", 0}, {"E", 0}}, Probabilities(h, overlay.Name))
         Assert.Contains("between 06/01/2026", CStr(overlay.Props("_notes$")))
+        ' D, Sun 18:00-Tue 06:00, holds the whole of Monday: 24 of its 36 hours
+        Process(h, "#", "All", False, Sub(t)
+                                          t.chk4.Checked = True
+                                          t.dtpEarliestDate.Value = #1/12/2026#
+                                          t.dtpEarliestTime.Value = #1/12/2026 12:00:00 AM#
+                                          t.dtpLatestDate.Value = #1/13/2026#
+                                          t.dtpLatestTime.Value = #1/13/2026 12:00:00 AM#
+                                      End Sub)
+        Assert.Equal(0.6667, Probabilities(h, h.App.Documents(0).Overlays.Last().Name)("D"))
     End Sub
 
     <Fact>
@@ -135,8 +166,8 @@ Public Class AoristicTests
                                             Next
                                             f.Close()
                                         End Sub)
-        ' the whole day numbers round: Mon 5th 20:00 gives the 6th, Wed 14th 21:50 the 15th
-        Assert.Equal({#1/6/2026#, #1/15/2026#, #1/6/2026#, #1/15/2026#, Date.Today, Date.Today}, presets)
+        ' the earliest keeps its day, Mon 5th 20:00 gives the 5th; the latest rounds, Wed 14th 21:50 the 15th
+        Assert.Equal({#1/5/2026#, #1/15/2026#, #1/5/2026#, #1/15/2026#, Date.Today, Date.Today}, presets)
     End Sub
 
 End Class

@@ -74,6 +74,17 @@ Public Class ChartTests
     End Sub
 
     <Fact>
+    Public Sub ACheckedAoristicOptionGivesWayToTheYearlyChart()
+        Dim h = Incidents()
+        Chart(h, "", "Yearly", Sub(t)
+                                   t.optAoristic.Checked = True
+                                   t.optYearly.Checked = True
+                                   t.cboDateTime.SelectedItem = "Earliest#"
+                               End Sub)
+        Assert.Equal({"Incidents per Month", "Month Slots"}, h.Overlay("Times").Themes.Select(Function(t) t.Name))
+    End Sub
+
+    <Fact>
     Public Sub AoristicChartSpreadsEachSpanOverTheHoursItTouches()
         Dim h = Incidents()
         Chart(h, "", "Aoristic", Sub(t)
@@ -120,6 +131,31 @@ Public Class ChartTests
     End Sub
 
     <Fact>
+    Public Sub AnIncidentWithinOneHourCountsOnceAndOneOverSeveralDaysSharesOne()
+        Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-05 10:15", "2026-01-07 10:45"}, {"1", "1", "Burglary", "1", "2026-01-08 10:15", "2026-01-08 10:45"})
+        Aoristic(h, False, False)
+        ' Thu 10:15-10:45 fills its hour; Mon 10:00 to Wed 10:00 is 48 slots, the hour of Wed 10:00 left out
+        Assert.Equal(1, Day(h, "THURSDAY")(10))
+        Dim share = Math.Round(1 / 48, 4)
+        Assert.Equal(Enumerable.Repeat(share, 24), Day(h, "TUESDAY"))
+        Assert.Equal(Enumerable.Repeat(share, 10).Concat(Enumerable.Repeat(0.0, 14)), Day(h, "WEDNESDAY"))
+    End Sub
+
+    <Theory>
+    <InlineData("Date$")>
+    <InlineData("#")>
+    Public Sub AnEmptyEarliestIsReportedAsMissing(ByVal column As String)
+        Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-05 20:00", "2026-01-05 21:00"}, {"2", "1", "Burglary", "1", "", "2026-01-06 15:00"})
+        Chart(h, "", "", Sub(t)
+                             t.optAoristic.Checked = True
+                             t.cboEarliest.SelectedItem = "Earliest" & column
+                             t.cboLatest.SelectedItem = "Latest" & column
+                             t.chkTimeSpan24.Checked = False
+                         End Sub)
+        Assert.Contains("1 record(s) with missing 'Earliest' and/or 'Latest' values", h.Messages.Single())
+    End Sub
+
+    <Fact>
     Public Sub ASpanOfThreeDaysFillsTheDayBetween()
         Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-10 22:00", "2026-01-12 01:00"})
         Aoristic(h, False, False)
@@ -141,14 +177,16 @@ Public Class ChartTests
         Assert.Single(h.Messages)
     End Sub
 
-    <Fact>
-    Public Sub AMissingEarliestDateTakesItsOwnFallbackTimeNotThePreviousIncidents()
+    <Theory>
+    <InlineData("Latest#")>
+    <InlineData("LatestDate$")>
+    Public Sub AMissingEarliestDateTakesItsOwnFallbackTimeNotThePreviousIncidents(ByVal fallback As String)
         Dim h As New Harness({"1", "1", "Burglary", "1", "2026-01-05 20:00", "2026-01-05 21:00"}, {"2", "1", "Burglary", "1", "", "2026-01-06 15:00"})
         Chart(h, "", "", Sub(t)
                              t.optAoristic.Checked = True
                              t.cboEarliest.SelectedItem = "EarliestTime@"
                              t.cboLatest.SelectedItem = "LatestTime@"
-                             t.cboDateTime.SelectedItem = "Latest#"
+                             t.cboDateTime.SelectedItem = fallback
                              t.chkTimeSpan24.Checked = False
                              t.chkSingleTime.Checked = True
                          End Sub)

@@ -72,8 +72,8 @@ Public Class TimelineTests
                                             Next
                                             f.Close()
                                         End Sub)
-        ' whole day numbers round: the 4th at 23:00 gives the 5th
-        Assert.Equal({#1/5/2026#, #1/9/2026#, #1/5/2026#, #1/9/2026#, Date.Today, Date.Today}, found)
+        ' the first incident's day is kept: the 4th at 23:00 gives the 4th
+        Assert.Equal({#1/4/2026#, #1/9/2026#, #1/4/2026#, #1/9/2026#, Date.Today, Date.Today}, found)
     End Sub
 
 End Class
