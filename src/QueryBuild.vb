@@ -325,12 +325,11 @@ Public Class QueryBuild
         If txtCol22.BackColor = Color.AliceBlue Then
             txtCol22.Text = sCol1
             If sCol1.EndsWith("$") And sCol1.Contains("Date") Then
-                ' Text date columns are converted from characters 1-2, 4-5, 7-10, 12-13, 15-16 and
-                ' 18-19. This fits text laid out as dd/mm/yyyy hh:mm:ss.
+                ' Text date columns are converted from characters 1-2, 4-5 and 7-10, the day number
+                ' of text laid out as dd/mm/yyyy; the time of day is left out.
                 txtCol2.Text = "Round(CvDate(Val(Mid(" & sCol1 & ", 7,4)), " & _
                 "Val(Mid(" & sCol1 & ", 4, 2)), Val(Left(" & sCol1 & ", 2))," & _
-                "Val(Mid(" & sCol1 & ", 12, 2)),Val(Mid(" & sCol1 & ", 15, 2))," & _
-                "Val(Mid(" & sCol1 & ", 18, 2))),0)"
+                "0,0,0),0)"
                 txtCol22.Text = sCol1
                 dtpInsertDate.Visible = True
                 dtpInsertDate.Enabled = True
@@ -349,8 +348,7 @@ Public Class QueryBuild
         If sCol1.EndsWith("$") And sCol1.Contains("Date") Then
             txtCol1.Text = "Round(CvDate(Val(Mid(" & sCol1 & ", 7,4)), " & _
             "Val(Mid(" & sCol1 & ", 4, 2)), Val(Left(" & sCol1 & ", 2))," & _
-            "Val(Mid(" & sCol1 & ", 12, 2)),Val(Mid(" & sCol1 & ", 15, 2))," & _
-            "Val(Mid(" & sCol1 & ", 18, 2))),0)"
+            "0,0,0),0)"
             txtCol11.Text = sCol1
             dtpInsertDate.Visible = True
             dtpInsertDate.Enabled = True
@@ -369,6 +367,8 @@ Public Class QueryBuild
 
         Dim sVal As String = lvwValues.SelectedItems.Item(0).Text
         Dim sCol1 As String = lstColumns.SelectedItems.Item(0).SubItems.Item(1).Text
+        ' The red rows are notices, not values.
+        If lvwValues.SelectedItems.Item(0).ForeColor = Color.Red Then Return
         If txtVal22.BackColor = Color.AliceBlue Then
             If sCol1.EndsWith("$") Then
                 If sCol1.Contains("Date") Then
@@ -383,9 +383,9 @@ Public Class QueryBuild
             Else
                 If sCol1.Contains("Date") Then
                     txtVal2.Text = sVal
-                    ' The listed value is taken as an OA serial for display. Double.Parse uses the
-                    ' current culture and throws on text that is not a number.
-                    txtVal22.Text = CDate(DateTime.FromOADate(Double.Parse(sVal)))
+                    ' The listed value is taken as an OA serial for display; Val reads an empty
+                    ' value as 0.
+                    txtVal22.Text = CDate(DateTime.FromOADate(Val(sVal)))
                 Else
                     txtVal2.Text = sVal
                     txtVal22.Text = sVal
@@ -404,7 +404,7 @@ Public Class QueryBuild
         Else
             If sCol1.Contains("Date") Then
                 txtVal1.Text = sVal
-                txtVal11.Text = CDate(DateTime.FromOADate(Double.Parse(sVal)))
+                txtVal11.Text = CDate(DateTime.FromOADate(Val(sVal)))
             Else
                 txtVal1.Text = sVal
                 txtVal11.Text = sVal

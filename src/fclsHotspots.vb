@@ -199,7 +199,7 @@ Public Class fclsHotspots
         Dim HandVf As String = HandV
 
         'the lowest value appears as white
-        HandVf = HandVf.Replace("#v#", MinZ.ToString)
+        HandVf = HandVf.Replace("#v#", CDbl(MinZ).ToString(System.Globalization.CultureInfo.InvariantCulture))
         HandVf = HandVf.Replace("#h#", "0")
         HandVf = HandVf.Replace("#s#", "240")
         HandVf = HandVf.Replace("#l#", "240")
@@ -211,7 +211,7 @@ Public Class fclsHotspots
         For n As Integer = 1 To NumLevels - 4
             'do the formatting
             HandVf = HandV
-            HandVf = HandVf.Replace("#v#", (MinZ + (LevelInc * n)).ToString)
+            HandVf = HandVf.Replace("#v#", CDbl(MinZ + (LevelInc * n)).ToString(System.Globalization.CultureInfo.InvariantCulture))
             HandVf = HandVf.Replace("#h#", (startcolour - (nextClrIncrement * (n - 1))).ToString)
             'set all base sat at 240
             HandVf = HandVf.Replace("#s#", "240")
@@ -223,7 +223,7 @@ Public Class fclsHotspots
         For n As Integer = NumLevels - 3 To NumLevels - 1
             'do the formatting
             HandVf = HandV
-            HandVf = HandVf.Replace("#v#", (MinZ + (LevelInc * n)).ToString)
+            HandVf = HandVf.Replace("#v#", CDbl(MinZ + (LevelInc * n)).ToString(System.Globalization.CultureInfo.InvariantCulture))
             HandVf = HandVf.Replace("#h#", "0")
             'set all base sat at 240
             HandVf = HandVf.Replace("#s#", "240")

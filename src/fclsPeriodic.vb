@@ -51,7 +51,7 @@ Public Class fclsPeriodic
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         ' Clearing the selections before the items fires their change handlers while the old
         ' entries still exist. At -1 neither handler rewrites the formula, and the Between Dates
-        ' handler disables the Last X Days And/Or combo.
+        ' handler leaves the Last X Days And/Or combo enabled only for a complete first phrase.
         cboBetweenDateTimeCols.SelectedIndex = -1
         cboLastXDaysCols.SelectedIndex = -1
         ' The combo index is used as the overlay number, so the items must stay in overlay order.
@@ -434,19 +434,22 @@ Public Class fclsPeriodic
         Dim loStringBuilder As New System.Text.StringBuilder
 
         If cboBetweenDateTimeCols.SelectedIndex >= 0 Then
+            ' A text column is read as dd/mm/yyyy and compared by its day number.
+            Dim lsColumn As String = cboBetweenDateTimeCols.Text
+            If lsColumn.EndsWith("$") Then lsColumn = "CvDate(Val(Mid(" & lsColumn & ", 7,4)), Val(Mid(" & lsColumn & ", 4, 2)), Val(Left(" & lsColumn & ", 2)),0,0,0)"
 
             'construct the query formula, default to be ("Column Name" >= "Start Date" And "Column Name" <= "End Date")
             '1. encompass the entire query with parenthesis
             loStringBuilder.Append("(")
             '2. Append the Start Date Column Name
-            loStringBuilder.Append(cboBetweenDateTimeCols.Text)
+            loStringBuilder.Append(lsColumn)
 
             '3. Choose equal to operator's version.
             loStringBuilder.Append(" >= ")
 
-            ' Text and picture columns are compared with quoted short date strings in the current
+            ' Date (@) columns are compared with quoted short date strings in the current
             ' culture's format. All other columns are compared with OLE Automation day numbers.
-            If cboBetweenDateTimeCols.Text.EndsWith("@") Or cboBetweenDateTimeCols.Text.EndsWith("$") Then
+            If cboBetweenDateTimeCols.Text.EndsWith("@") Then
                 '5. Begin first date phrase.
                 loStringBuilder.Append(Chr(34))
                 loStringBuilder.Append(dtpBetweenDate1.Value.ToShortDateString)
@@ -454,7 +457,7 @@ Public Class fclsPeriodic
                 '6.  put in the matching And from Step 5
                 loStringBuilder.Append(" And ")
                 '7.Append the Start Date Column Name
-                loStringBuilder.Append(cboBetweenDateTimeCols.Text)
+                loStringBuilder.Append(lsColumn)
                 '8. Complete the Value part
                 loStringBuilder.Append(" <= ")
                 loStringBuilder.Append(Chr(34))
@@ -472,7 +475,7 @@ Public Class fclsPeriodic
                 '6.  put in the matching And from Step 5
                 loStringBuilder.Append(" And ")
                 '7.Append the Start Date Column Name
-                loStringBuilder.Append(cboBetweenDateTimeCols.Text)
+                loStringBuilder.Append(lsColumn)
                 '8. Complete the Value part
                 loStringBuilder.Append(" <= ")
                 loStringBuilder.Append(loDateValue2.Date.ToOADate.ToString)
@@ -494,6 +497,9 @@ Public Class fclsPeriodic
         ' Needs a selected column and a whole number of days; otherwise an empty string is
         ' returned.
         If cboLastXDaysCols.SelectedIndex >= 0 And Integer.TryParse(cboPastNumOfDays.Text, lnValue) Then
+            ' A text column is read as dd/mm/yyyy and compared by its day number.
+            Dim lsColumn As String = cboLastXDaysCols.Text
+            If lsColumn.EndsWith("$") Then lsColumn = "CvDate(Val(Mid(" & lsColumn & ", 7,4)), Val(Mid(" & lsColumn & ", 4, 2)), Val(Left(" & lsColumn & ", 2)),0,0,0)"
 
             'construct the query formula for last days
             'we want to determine from todays date what X days in the past and find all the records based on this date
@@ -507,12 +513,12 @@ Public Class fclsPeriodic
             '1. encompass the entire query with parenthesis
             loStringBuilder.Append("(")
             '2. Append the Start Date Column Name
-            loStringBuilder.Append(cboLastXDaysCols.Text)
+            loStringBuilder.Append(lsColumn)
 
             '3. Choose equal to operator's version.
             loStringBuilder.Append(" >= ")
 
-            If cboLastXDaysCols.Text.EndsWith("@") Or cboLastXDaysCols.Text.EndsWith("$") Then
+            If cboLastXDaysCols.Text.EndsWith("@") Then
                 '5. Begin first date phrase.
                 loStringBuilder.Append(Chr(34))
 
@@ -521,7 +527,7 @@ Public Class fclsPeriodic
                 '6.  put in the matching And from Step 5
                 loStringBuilder.Append(" And ")
                 '7.Append the Start Date Column Name
-                loStringBuilder.Append(cboLastXDaysCols.Text)
+                loStringBuilder.Append(lsColumn)
                 '8. Complete the Value part
                 loStringBuilder.Append(" <= ")
                 loStringBuilder.Append(Chr(34))
@@ -538,7 +544,7 @@ Public Class fclsPeriodic
                 '6.  put in the matching And from Step 5
                 loStringBuilder.Append(" And ")
                 '7.Append the Start Date Column Name
-                loStringBuilder.Append(cboLastXDaysCols.Text)
+                loStringBuilder.Append(lsColumn)
                 '8. Complete the Value part
                 loStringBuilder.Append(" <= ")
                 loStringBuilder.Append(Date.Now.Date.ToOADate.ToString)
@@ -698,11 +704,10 @@ Public Class fclsPeriodic
             ' Contains("Date") is case-sensitive, so only column names with that exact spelling
             ' get the date expression.
             If strFormula.EndsWith("$") And strFormula.Contains("Date") Then
-                ' The text column is read as the fixed layout dd/mm/yyyy hh:mm:ss: characters 1-2
-                ' are the day, 4-5 the month, 7-10 the year, 12-13 the hour, 15-16 the minute and
-                ' 18-19 the second. The result is rounded to whole days to match the Round(n,0)
-                ' values written by dtpInsertDate_ValueChanged.
-                txtCol2.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),Val(Mid(" & strFormula & ", 12, 2)),Val(Mid(" & strFormula & ", 15, 2)),Val(Mid(" & strFormula & ", 18, 2))),0)"
+                ' The text column is read as the fixed layout dd/mm/yyyy: characters 1-2 are the
+                ' day, 4-5 the month and 7-10 the year. The time of day is left out, so the day
+                ' number matches the Round(n,0) values written by dtpInsertDate_ValueChanged.
+                txtCol2.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),0,0,0),0)"
                 txtCol22.Text = strFormula
                 dtpInsertDate.Enabled = True
             Else
@@ -715,7 +720,7 @@ Public Class fclsPeriodic
         Else
 
             If strFormula.EndsWith("$") And strFormula.Contains("Date") Then
-                txtCol1.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),Val(Mid(" & strFormula & ", 12, 2)),Val(Mid(" & strFormula & ", 15, 2)),Val(Mid(" & strFormula & ", 18, 2))),0)"
+                txtCol1.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),0,0,0),0)"
                 txtCol11.Text = strFormula
                 dtpInsertDate.Enabled = True
             Else
@@ -734,6 +739,8 @@ Public Class fclsPeriodic
         ' Both lists need a selection; SelectedItems(0) throws when either is empty.
         Dim strValue As String = lvwValues.SelectedItems(0).Text
         Dim strFormula As String = lstColumns.SelectedItems(0).SubItems(1).Text
+        ' The red rows are notices, not values.
+        If lvwValues.SelectedItems(0).ForeColor = Color.Red Then Exit Sub
 
         If txtVal22.BackColor = Color.AliceBlue Then
 
@@ -756,7 +763,7 @@ Public Class fclsPeriodic
                     txtVal2.Text = strValue
                     ' A numeric date column keeps the day number in the formula and shows it
                     ' converted to a date in the visible box.
-                    txtVal22.Text = Date.FromOADate(Double.Parse(strValue))
+                    txtVal22.Text = Date.FromOADate(Val(strValue))
                 Else
                     txtVal2.Text = strValue
                     txtVal22.Text = strValue
@@ -781,7 +788,7 @@ Public Class fclsPeriodic
             Else
                 If strFormula.Contains("Date") Then
                     txtVal1.Text = strValue
-                    txtVal11.Text = Date.FromOADate(Double.Parse(strValue))
+                    txtVal11.Text = Date.FromOADate(Val(strValue))
                 Else
                     txtVal1.Text = strValue
                     txtVal11.Text = strValue
@@ -966,13 +973,14 @@ Public Class fclsPeriodic
                 End If
             Next
 
-            If found Then
+            ' A formula can be saved under a new name when no property filter exists yet.
+            If found Or SaveForm.Formula <> "" Then
 
                 ' a property filter was found, so add it to the form
                 SaveForm.ShowDialog(Me)
 
                 ' After saving, the box is replaced with the formula stored under the chosen name.
-                ' With no property filter in the catalog, the dialog is not shown at all.
+                ' With no property filter in the catalog and no formula, the dialog is not shown.
                 If Not SaveForm.Cancelled Then
                     Dim sFormula As String = SIS.GetPropertyFilterFormula(SaveForm.Filter)
                     rtbFormula.Text = sFormula
@@ -1433,7 +1441,7 @@ Public Class fclsPeriodic
         ThemeDef.Append(Rows.ToString)
         For nCount As Integer = 0 To Rows - 1
             ThemeDef.Append(",")
-            ThemeDef.Append(MinZ + (Increment * nCount))
+            ThemeDef.Append(CDbl(MinZ + (Increment * nCount)).ToString(System.Globalization.CultureInfo.InvariantCulture))
             ThemeDef.Append(":")
             If (SIS.GetInt(2, 0, "_VersionMajor&") > 6) Then
                 ThemeDef.Append("240:240:")
@@ -1742,13 +1750,13 @@ Public Class fclsPeriodic
     Private Sub cboBetweenDateTimeCols_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBetweenDateTimeCols.SelectedIndexChanged
 
         ' A Between Dates phrase gives the Last X Days phrase something to join to, so its
-        ' connector is enabled. Clearing to -1 does not rewrite the formula;
-        ' btnClearBetweenDatesQuery_Click does that itself.
+        ' connector is enabled; without one, only a complete first phrase does. Clearing to -1
+        ' does not rewrite the formula; btnClearBetweenDatesQuery_Click does that itself.
         If cboBetweenDateTimeCols.SelectedIndex >= 0 Then
             cboAndOrLastXDays.Enabled = True
             WriteFormula()
         Else
-            cboAndOrLastXDays.Enabled = False
+            cboAndOrLastXDays.Enabled = GetSubFormulaString(eSubFormulaType.eSubFormulaTypePhrase1) <> ""
         End If
 
     End Sub

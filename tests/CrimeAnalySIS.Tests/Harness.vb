@@ -36,6 +36,14 @@ Public Class Harness
         Dim addIn As New Loader(App)
     End Sub
 
+    ''' <summary>Adds an overlay to the map from lines of a map file: a header, then an item a line.</summary>
+    Public Sub AddOverlay(ByVal name As String, ParamArray lines As String())
+        Dim file = Path.Combine(Path.GetTempPath(), "crimetests" & Guid.NewGuid().ToString("N"), name & ".txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        IO.File.WriteAllLines(file, lines)
+        Map.Import(file, Map.Overlays.Count)
+    End Sub
+
     Private Shared Function Num(ByVal d As Date?) As String
         Return If(d.HasValue, d.Value.ToOADate().ToString("R", CultureInfo.InvariantCulture), "")
     End Function

@@ -32,9 +32,12 @@ Public Class HotspotTests
         Return h.Overlay("Hotspots").Dataset.Items.Single()
     End Function
 
-    <Fact>
-    Public Sub ScatterGridCountsTheIncidentsInEachCellAndCarriesTheHotspotTheme()
+    <Theory>
+    <InlineData("en-GB")>
+    <InlineData("de-DE")>
+    Public Sub ScatterGridCountsTheIncidentsInEachCellAndCarriesTheHotspotTheme(ByVal culture As String)
         Dim h = Incidents()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
         Hotspots(h, "", False, Dialog(Sub(d) d.txtCellSize.Text = "32"))
         Dim g = Grid(h)
         Assert.Equal("3 1;0 1", g.GetValue("_cells$"))

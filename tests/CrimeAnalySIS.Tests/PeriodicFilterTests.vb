@@ -62,6 +62,7 @@ Public Class PeriodicFilterTests
     <Theory>
     <InlineData("Earliest#")>
     <InlineData("EarliestTime@")>
+    <InlineData("EarliestDate$")>
     Public Sub BetweenDatesCountsTheIncidentsOnThoseDays(ByVal column As String)
         Dim h = Incidents()
         Dim counted As String = ""
@@ -78,7 +79,8 @@ Public Class PeriodicFilterTests
 
     <Fact>
     Public Sub AValueOfATextDateColumnCountsTheIncidentsOfThatDay()
-        Dim h As New Harness({"1", "1", "Theft", "1", "2026-01-07 09:00", ""}, {"2", "1", "Theft", "1", "2026-01-07 10:00", ""}, {"3", "1", "Theft", "1", "2026-01-08 09:00", ""})
+        Dim h As New Harness({"1", "1", "Theft", "1", "2026-01-07 09:00", ""}, {"2", "1", "Theft", "1", "2026-01-07 10:00", ""}, {"3", "1", "Theft", "1", "2026-01-08 09:00", ""},
+                             {"4", "1", "Theft", "1", "2026-01-07 13:00", ""})
         Dim seen As New List(Of String)
         h.Click("Periodic and Hotspots...", Sub(f)
                                                  Dim p = CType(f, fclsPeriodic)
@@ -90,17 +92,20 @@ Public Class PeriodicFilterTests
                                                  seen.Add(Count(p))
                                                  f.Close()
                                              End Sub)
-        Assert.Equal({"07/01/2026 09:00:00", "2 items"}, seen)
+        ' the afternoon incident counts on its own day
+        Assert.Equal({"07/01/2026 09:00:00", "3 items"}, seen)
     End Sub
 
-    <Fact>
-    Public Sub LastXDaysCountsTheIncidentsOfThosePastDays()
+    <Theory>
+    <InlineData("Earliest#")>
+    <InlineData("EarliestDate$")>
+    Public Sub LastXDaysCountsTheIncidentsOfThosePastDays(ByVal column As String)
         Dim day = Function(n As Integer) Date.Today.AddDays(-n).AddHours(9).ToString("yyyy-MM-dd HH:mm")
         Dim h As New Harness({"1", "1", "Theft", "1", day(3), day(3)}, {"2", "1", "Theft", "1", day(10), day(10)}, {"3", "1", "Theft", "1", day(40), day(40)})
         Dim counts As New List(Of String)
         h.Click("Periodic and Hotspots...", Sub(f)
                                                  Dim p = CType(f, fclsPeriodic)
-                                                 p.cboLastXDaysCols.SelectedItem = "Earliest#"
+                                                 p.cboLastXDaysCols.SelectedItem = column
                                                  counts.Add(Count(p))
                                                  p.cboPastNumOfDays.SelectedItem = "30"
                                                  counts.Add(Count(p))
@@ -118,7 +123,6 @@ Public Class PeriodicFilterTests
                     Dim p = CType(f, fclsPeriodic)
                     p.btnRecall.PerformClick()
                     p.rtbFormula.Text = "Crime$ = 'Theft'"
-                    Count(p)
                     p.btnSave.PerformClick()
                     formulas.Add(p.rtbFormula.Text)
                     p.rtbFormula.Text = "Beat& = 3"
@@ -141,6 +145,43 @@ Public Class PeriodicFilterTests
         Assert.Equal({"There are no suitable saved filters available", "Please enter a name for the filter"}, h.Messages)
         Assert.Equal({"Crime$ = 'Theft'", "Crime$ = 'Theft'"}, formulas)
         Assert.Equal("Property", New MapModeller(h.App, h.Map).GetFilterClass("Thefts"))
+    End Sub
+
+    <Fact>
+    Public Sub ClearingBetweenDatesKeepsLastXDaysJoinedToTheFirstPhrase()
+        Dim h = Incidents()
+        Dim formula = ""
+        h.Click("Periodic and Hotspots...", Sub(f)
+                                                 Dim p = CType(f, fclsPeriodic)
+                                                 PickColumn(p, "Crime$")
+                                                 p.btnAddColumn.PerformClick()
+                                                 PickValue(p, "Burglary")
+                                                 p.btnAddValue.PerformClick()
+                                                 p.cboBetweenDateTimeCols.SelectedItem = "Earliest#"
+                                                 p.cboLastXDaysCols.SelectedItem = "Earliest#"
+                                                 p.btnClearBetweenDatesQuery.PerformClick()
+                                                 formula = p.rtbFormula.Text
+                                                 f.Close()
+                                             End Sub)
+        Assert.StartsWith("Crime$ = ""Burglary"" And (Earliest# >= ", formula)
+    End Sub
+
+    <Fact>
+    Public Sub TheRedNoticeRowsOfANumericDateColumnAreNoValue()
+        Dim h = Incidents()
+        h.AddOverlay("Reports", {"X#" & vbTab & "Y#" & vbTab & "ReportDate#"}.Concat(Enumerable.Range(0, 300).Select(Function(n) "1" & vbTab & "1" & vbTab & (46000 + n))).ToArray())
+        Dim formula = ""
+        h.Click("Periodic and Hotspots...", Sub(f)
+                                                 Dim p = CType(f, fclsPeriodic)
+                                                 p.cboOverlays.SelectedIndex = 1
+                                                 PickColumn(p, "ReportDate#")
+                                                 p.btnAddColumn.PerformClick()
+                                                 PickValue(p, " Over 256 values")
+                                                 Harness.Raise(p.lvwValues, "OnDoubleClick")
+                                                 formula = p.txtVal1.Text
+                                                 f.Close()
+                                             End Sub)
+        Assert.Equal("", formula)
     End Sub
 
     <Fact>
