@@ -267,8 +267,10 @@ Partial Public Class CrimeWizard
                 cboLatest.Items.Add(type)
             End If
         Next
-        cboEarliest.SelectedIndex = 0
-        cboLatest.SelectedIndex = 0
+        If cboEarliest.Items.Count > 0 Then
+            cboEarliest.SelectedIndex = 0
+            cboLatest.SelectedIndex = 0
+        End If
 
     End Sub
 
@@ -284,6 +286,7 @@ Partial Public Class CrimeWizard
         ElseIf Me.chk4.Checked Then
             DoDefinedTime()
         End If
+        Me.Cursor = Cursors.Default
 
     End Sub
 
@@ -340,7 +343,7 @@ Partial Public Class CrimeWizard
 
                 ' A latest time before the earliest one is marked -1 rather than given a share.
                 If ts.Ticks < 0 Then
-                    probArray(fday) = -1
+                    probArray(uchoice) = -1
                 ElseIf Int(dtEarly) = Int(dtLate) Then
                     probArray(fday) = 1
                 Else
@@ -363,9 +366,10 @@ Partial Public Class CrimeWizard
                 End If
 
             Catch e As Exception
+                ' Unreadable or unparsable dates give -1.
+                probArray(uchoice) = -1
             End Try
-            ' Also reached when the try block threw. In that case tsgt24 stays False and every
-            ' day's probability stays 0.
+            ' Also reached when the try block threw. In that case tsgt24 stays False.
             SIS.SetInt(0, 0, "bTimeSpan24&", tsgt24)
             If probArray(uchoice) > 1 Then
                 SIS.SetFlt(0, 0, "Probability#", -1)
@@ -468,7 +472,7 @@ Partial Public Class CrimeWizard
                     probrat = -1 ' no date
                 ElseIf Int(dtEarly) = Int(dtLate) Then
                     ' both on the same day
-                    If minhr >= start And maxhr < endHr Then
+                    If minhr >= start And maxhr <= endHr Then
                         probrat = (maxhr - minhr) / TotalHrs
                     ElseIf minhr <= start And maxhr >= endHr Then
                         probrat = 1 ' incident is wholly within the time
@@ -479,6 +483,11 @@ Partial Public Class CrimeWizard
                     ElseIf maxhr > endHr And minhr >= start Then
                         probrat = (endHr - minhr) / TotalHrs
                     End If
+                ElseIf endHr >= start Then
+                    ' The latest time of day is not before the earliest: each calendar day crossed
+                    ' adds one whole window, and the hours from the earliest to the latest time of
+                    ' day add their overlap with it.
+                    probrat = ((Int(dtLate) - Int(dtEarly)) * (maxhr - minhr) + Math.Max(0, Math.Min(maxhr, endHr) - Math.Max(minhr, start))) / TotalHrs
                 ElseIf dayDif = 0 Then
                     If maxhr <= start And minhr >= endHr Then
                         probrat = 0
@@ -486,10 +495,12 @@ Partial Public Class CrimeWizard
                         probrat = (maxhr - minhr) / TotalHrs
                     ElseIf maxhr < endHr And minhr >= 0 Then
                         probrat = (maxhr - minhr) / TotalHrs
-                    ElseIf minhr <= start And maxhr > start Then
+                    ElseIf minhr <= start And maxhr > start And minhr >= endHr Then
                         probrat = (maxhr - start) / TotalHrs
                     ElseIf minhr < endHr And maxhr > start Then
                         probrat = (endHr - minhr + (maxhr - start)) / TotalHrs
+                    ElseIf minhr < endHr Then
+                        probrat = (endHr - minhr) / TotalHrs
                     End If
                 Else ' different days
                     If maxhr <= start And minhr >= endHr Then
@@ -498,10 +509,12 @@ Partial Public Class CrimeWizard
                         probrat = (maxhr - minhr) / TotalHrs
                     ElseIf maxhr < endHr And minhr >= 0 Then
                         probrat = (maxhr - minhr) / TotalHrs
-                    ElseIf minhr <= start And maxhr > start Then
+                    ElseIf minhr <= start And maxhr > start And minhr >= endHr Then
                         probrat = (maxhr - start) / TotalHrs
                     ElseIf minhr < endHr And maxhr > start Then
                         probrat = (endHr - minhr + (maxhr - start)) / TotalHrs
+                    ElseIf minhr < endHr Then
+                        probrat = (endHr - minhr) / TotalHrs
                     End If
                     ' Each whole day counted in dayDif adds one full window's share. Example: a
                     ' 2-hour window across a 50-hour span with dayDif 2 adds 2 * 2 / 50 = 0.08.

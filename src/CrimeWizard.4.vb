@@ -91,7 +91,8 @@ Partial Public Class CrimeWizard
                         dOverlap = dDateEnd.Subtract(dOverlapStartTime).TotalHours / dTimeSpan.TotalHours
                         If dOverlap < 0 Then dOverlap = 0
                     Else
-                        dOverlap = 0
+                        ' The whole window lies inside the incident's span.
+                        dOverlap = dOverlapEndTime.Subtract(dOverlapStartTime).TotalHours / dTimeSpan.TotalHours
                     End If
 
                     If dTimeSpan.TotalHours > 24 Then
@@ -209,12 +210,12 @@ Partial Public Class CrimeWizard
                 dRoundedStart = RoundDown(dStart, dORounding)
                 dRoundedEnd = RoundUp(dEnd, dORounding)
 
-                ' The comparisons are strict, so a rounded bound lying exactly on a window bound
-                ' does not count by itself. Items failing all three clauses are not given a
+                ' A rounded bound lying exactly on a window bound counts only when the incident
+                ' covers the whole window. Items failing all three clauses are not given a
                 ' probability.
                 If (dRoundedEnd > dOverlapTimeStart And dRoundedEnd < dOverlapTimeEnd) _
                      Or (dRoundedStart > dOverlapTimeStart And dRoundedStart < dOverlapTimeEnd) _
-                     Or (dRoundedStart < dOverlapTimeStart And dRoundedEnd > dOverlapTimeEnd) Then
+                     Or (dRoundedStart <= dOverlapTimeStart And dRoundedEnd >= dOverlapTimeEnd) Then
 
                     ' Chance per one-hour block: one hour divided by the rounded length. Example:
                     ' 20:00 to 00:00 is 4 hours, so 0.041667 / 0.166667 = 0.25.
@@ -342,7 +343,7 @@ Partial Public Class CrimeWizard
             .SetInt(12, 0, "_bMapTip&", True)
             ' Only numeric date fields (# or &) get a formatted map-tip column.
             If cboLatest.Text.EndsWith("#") Or cboLatest.Text.EndsWith("&") Then
-                .InsertSchemaColumn("FormatDate(" & cboLatest.Text & ", '%A %d/%m/%Y %H:%M:')")
+                .InsertSchemaColumn("FormatDate(" & cboLatest.Text & ", '%A %d/%m/%Y %H:%M')")
                 .SetStr(12, 0, "_description$", "Latest")
                 .SetInt(12, 0, "_bMapTip&", True)
             End If
@@ -400,10 +401,8 @@ Partial Public Class CrimeWizard
                     ' Each line of the statistics holds a label and a value separated by a tab.
                     ' The value on the third line (index 2) is used as the earliest date.
                     sResults = .GetCursorFieldStatistics("CursorEarliest", 0).Split(ControlChars.CrLf)
-                    ' Assigning Val's Double to an Integer rounds to the nearest whole day. The
-                    ' time of day is dropped, and a time after noon moves the date to the next
-                    ' day.
-                    Dim iEarliestTime As Integer = Val(sResults(2).Split(ControlChars.Tab)(1))
+                    ' Int keeps the earliest incident's day; the time of day is dropped.
+                    Dim iEarliestTime As Integer = Int(Val(sResults(2).Split(ControlChars.Tab)(1)))
                     .CloseCursor("CursorEarliest")
                     dtpEarliestDate.Value = Date.FromOADate(iEarliestTime)
                 Catch ex As Exception
@@ -463,8 +462,7 @@ Partial Public Class CrimeWizard
                     cboDateTime.Items.Add(sColName)
                 End If
             Next i
-            ' This throws if no column matched, as index 0 does not exist in an empty list.
-            cboDateTime.SelectedIndex = 0
+            If cboDateTime.Items.Count > 0 Then cboDateTime.SelectedIndex = 0
         End With
 
     End Sub
@@ -514,12 +512,16 @@ Partial Public Class CrimeWizard
     End Sub
     Private Sub dtpEndDate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpEndDate.ValueChanged
         ' Changing the index fires cboDays_SelectedIndexChanged, which rebuilds the trackbar. If
-        ' the index is already 0, nothing is rebuilt.
-        cboDays.SelectedIndex = 0
+        ' the index is already 0, the trackbar is rebuilt here, once the start is not after the end.
+        If cboDays.SelectedIndex <> 0 Then
+            cboDays.SelectedIndex = 0
+        ElseIf dtpStartDate.Value.Date <= dtpEndDate.Value.Date Then
+            UpdateDateTime()
+        End If
     End Sub
 
     Private Sub dtpStartDate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpStartDate.ValueChanged
-        cboDays.SelectedIndex = 0
+        dtpEndDate_ValueChanged(sender, e)
     End Sub
 
     Private Sub dtpStartTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpStartTime.ValueChanged
@@ -592,7 +594,8 @@ Partial Public Class CrimeWizard
         iOverlay = lbTimeOverlays.SelectedIndex
 
         sDateTime = cboDateTime.Text
-        ' With Days already at 0 the pickers rebuild nothing, so the bar is built once below.
+        ' With Days already at 0 the pickers rebuild the bar only while the start is not after
+        ' the end, and it is built again below from both new dates.
         cboDays.SelectedIndex = 0
 
         If sDateTime.EndsWith("$") Then
@@ -604,7 +607,7 @@ Partial Public Class CrimeWizard
                 Try
                     .OpenOverlayCursor("CursorDateTime", iOverlay, sDateTime, 0)
                     sResults = .GetCursorFieldStatistics("CursorDateTime", 0).Split(ControlChars.CrLf)
-                    dStart = Val(sResults(2).Split(ControlChars.Tab)(1))
+                    dStart = Int(Val(sResults(2).Split(ControlChars.Tab)(1)))
                     dEnd = Val(sResults(3).Split(ControlChars.Tab)(1))
                     .CloseCursor("CursorDateTime")
                     dtpStartDate.Value = Date.FromOADate(dStart)
@@ -695,12 +698,12 @@ Partial Public Class CrimeWizard
                 sDateTime = "CvDate(Val(Mid(" & sDateTime & ", 7, 4)), Val(Mid(" & sDateTime & ", 4, 2)), Val(Left(" & sDateTime & ", 2)), Val(Mid(" & sDateTime & ", 12, 2)), Val(Mid(" & sDateTime & ", 15, 2)), Val(Mid(" & sDateTime & ", 18, 2)))"
                 ' The slice is half-open and centred on the slider value, converted from minutes
                 ' back to days. Example: value 64,800,720 and increment 1440 give 45000 to 45001.
-                sFilter = sDateTime & " >= " & CStr((dValue - iIncrement / 2) / 1440) & " And " & sDateTime & " <" & CStr((dValue + iIncrement / 2) / 1440)
+                sFilter = sDateTime & " >= " & ((dValue - iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture) & " And " & sDateTime & " <" & ((dValue + iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 .CreatePropertyFilter("Timeslice", sFilter)
                 .SetOverlayFilter(iOverlay, "Timeslice")
                 .Redraw(32)
             Else
-                sFilter = sDateTime & " >= " & CStr((dValue - iIncrement / 2) / 1440) & " And " & sDateTime & " <" & CStr((dValue + iIncrement / 2) / 1440)
+                sFilter = sDateTime & " >= " & ((dValue - iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture) & " And " & sDateTime & " <" & ((dValue + iIncrement / 2) / 1440).ToString(System.Globalization.CultureInfo.InvariantCulture)
                 .CreatePropertyFilter("Timeslice", sFilter)
                 .SetOverlayFilter(iOverlay, "Timeslice")
                 .Redraw(32)

@@ -92,7 +92,8 @@ Partial Public Class CrimeWizard
                     bFilters = True
                 End If
             Next
-            If bFilters = True Then
+            ' A formula can be saved under a new name when no property filter exists yet.
+            If bFilters = True Or saveF.Formula <> "" Then
                 saveF.ShowDialog(Me)
                 If Not saveF.Cancelled Then
                     sFormula = Loader.SIS.GetPropertyFilterFormula(saveF.Filter)
@@ -276,8 +277,9 @@ Partial Public Class CrimeWizard
     ''' </summary>
     Private Sub optWeekly_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optYearly.CheckedChanged, optWeekly.CheckedChanged
         optAoristic.Enabled = optWeekly.Checked
-        cboEarliestC.Enabled = optYearly.Checked
-        cboLatestC.Enabled = optYearly.Checked
+        If optYearly.Checked Then optSingle.Checked = True
+        cboEarliestC.Enabled = optAoristic.Checked
+        cboLatestC.Enabled = optAoristic.Checked
         chkSingleTime.Enabled = optAoristic.Checked
     End Sub
 
@@ -311,7 +313,8 @@ Partial Public Class CrimeWizard
         Dim dIncHourValue As Double
 
         Dim b As Integer = 0
-        If tStart.Hour = tEnd.Hour Then
+        ' Only a span over several days stops its last day one hour short.
+        If tStart.Hour = tEnd.Hour And tOffset >= 1 Then
             b = 1
         Else
             b = 0
@@ -320,7 +323,7 @@ Partial Public Class CrimeWizard
         ' Spreads one incident over the hour slots it touches. Example: 10:15 to 13:40 rounds out
         ' to 10:00 to 14:00, tOffset = 4/24, b = 0, value = 1 / (4/24 * 24) = 0.25, added to hours
         ' 10 to 13, a total of 1.
-        dIncHourValue = Math.Round(1 / (tOffset * (24 - b)), 6)
+        dIncHourValue = Math.Round(1 / (tOffset * 24 - b), 6)
 
         ' A span under one day touches at most two weekdays, so only the start and end days are
         ' filled, split at midnight when they differ.
@@ -432,7 +435,8 @@ Partial Public Class CrimeWizard
                     tiDate = Loader.SIS.EvaluateFlt(0, 0, DateAttribute)
                 End If
             Catch ex As Exception
-
+                ' An unreadable date is left out of the chart.
+                Continue For
             End Try
             Dim tInciDay As Date = Date.FromOADate(tiDate)
 
@@ -448,7 +452,7 @@ Partial Public Class CrimeWizard
                 dWeekHours(i) += tChartWeek.Days(i).Hours(x)
             Next
         Next
-        CreateChart(tChartWeek, dWeekHours, 1, "", "Simple", False)
+        CreateChart(tChartWeek, dWeekHours, 1, Title, "Simple", False)
     End Sub
 
     Private Sub CreateChart(ByVal ChartWeek As Globals.Week, ByVal Summary() As Double, ByVal Period As Integer, ByVal Title As String, ByVal ChartType As String, ByVal bSWDPreView As Boolean)

@@ -207,6 +207,9 @@ Partial Public Class CrimeWizard
 
 
                 dValue = Val(saAttributes(2))
+                ' A text column holds the single date/time as text.
+                Dim dtValue As Date
+                If strAmountField.EndsWith("$") AndAlso DateTime.TryParse(saAttributes(2), dtValue) Then dValue = dtValue.ToOADate
 
                 Dim odtMin As Date = Date.FromOADate(dtmin)
                 Dim odtMax As Date = Date.FromOADate(dtMax)

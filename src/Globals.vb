@@ -107,6 +107,7 @@ Public Module Globals
         ' The wizard is built but never shown when the map has no overlays.
         If NumOverlays = 0 Then
             MsgBox("There are no overlays in the current SWD", MsgBoxStyle.Exclamation, "Crime Analysis")
+            Wizard.Dispose()
             Exit Sub
         End If
 
@@ -134,6 +135,7 @@ Public Module Globals
         End If
 
         Wizard.ShowDialog()
+        Wizard.Dispose()
 
     End Sub
 End Module

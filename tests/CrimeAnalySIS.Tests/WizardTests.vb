@@ -41,8 +41,8 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub HourWindowPathRemovesSpansOverADayAndGivesNoShareWhereNoCaseFits()
-        ' A 20:00-23:00, B 20:00-22:00 (no case of the window 21-22 fits it), C 48 hours
+    Public Sub HourWindowPathRemovesSpansOverADayAndSharesAWindowEndingWithTheIncident()
+        ' A 20:00-23:00, B 20:00-22:00 (ends with the window 21-22), C 48 hours
         Dim h As New Harness({"0", "0", "A", "1", "2026-01-05 20:00", "2026-01-05 23:00"},
                              {"0", "0", "B", "1", "2026-01-06 20:00", "2026-01-06 22:00"},
                              {"0", "0", "C", "1", "2026-01-07 20:00", "2026-01-09 20:00"})
@@ -57,7 +57,56 @@ Public Class WizardTests
                                                          Harness.Press(w, "Finish")
                                                          Harness.Press(w, "Cancel")
                                                      End Sub)
-        Assert.Equal({0.3333, 0}, Probabilities(h, "Within Timespan 21:00 & 22:00"))
+        Assert.Equal({0.3333, 0.5}, Probabilities(h, "Within Timespan 21:00 & 22:00"))
+    End Sub
+
+    <Fact>
+    Public Sub DateRangeAndHourWindowPathsShareOutSpansThatCoverThem()
+        ' D Sun 11th 18:00-Tue 13th 06:00 (36 h); G Mon 2 March 18:00-Tue 22:30 (28.5 h)
+        Dim h As New Harness({"0", "0", "D", "3", "2026-01-11 18:00", "2026-01-13 06:00"}, {"0", "0", "G", "1", "2026-03-02 18:00", "2026-03-03 22:30"})
+        Dim run = Sub(choose As Action(Of CrimeWizard))
+                      h.Click("Crime Analysis Wizard/Aoristic...", Sub(f)
+                                                                       Dim w = CType(f, CrimeWizard)
+                                                                       w.cboEarliest.SelectedItem = "Earliest#"
+                                                                       w.cboLatest.SelectedItem = "Latest#"
+                                                                       w.chkTimeSpan24.Checked = False
+                                                                       choose(w)
+                                                                       Harness.Press(w, "Next >")
+                                                                       Harness.Press(w, "Finish")
+                                                                       Harness.Press(w, "Cancel")
+                                                                   End Sub)
+                  End Sub
+        run(Sub(w)
+                w.chk4.Checked = True
+                w.dtpEarliestDate.Value = #1/12/2026#
+                w.dtpEarliestTime.Value = #1/12/2026 12:00:00 AM#
+                w.dtpLatestDate.Value = #1/13/2026#
+                w.dtpLatestTime.Value = #1/13/2026 12:00:00 AM#
+            End Sub)
+        ' D holds the whole of Monday 12th, 24 of its 36 hours
+        Assert.Equal({0.6667, 0}, Probabilities(h, h.Map.Overlays.Last().Name))
+        run(Sub(w)
+                w.chk1.Checked = True
+                w.cboStartHour1.SelectedItem = "21:00"
+                w.cboEndHour1.SelectedItem = "22:00"
+            End Sub)
+        ' D holds 21:00-22:00 on Sunday and Monday, G on Monday and Tuesday
+        Assert.Equal({Math.Round(2 / 36, 4), Math.Round(2 / 28.5, 4)}, Probabilities(h, "Within Timespan 21:00 & 22:00"))
+    End Sub
+
+    <Fact>
+    Public Sub AnOverlayWithoutNumberOrTextColumnsLeavesTheColumnListsEmpty()
+        Dim h = Incidents()
+        h.AddOverlay("Dates", "X#" & vbTab & "Y#" & vbTab & "When@", "1" & vbTab & "1" & vbTab & "2026-01-05 20:00:00")
+        Dim counts As New List(Of Integer)
+        h.Click("Crime Analysis Wizard/Aoristic...", Sub(f)
+                                                         Dim w = CType(f, CrimeWizard)
+                                                         w.lbAoristicOverlays.SelectedIndex = 1
+                                                         w.lbTimeOverlays.SelectedIndex = 1
+                                                         counts.AddRange({w.cboEarliest.Items.Count, w.cboDateTime.Items.Count})
+                                                         Harness.Press(w, "Cancel")
+                                                     End Sub)
+        Assert.Equal({0, 0}, counts)
     End Sub
 
     <Fact>
@@ -97,10 +146,16 @@ Public Class WizardTests
                                                          w.cboDays.SelectedItem = "1"
                                                          w.cboDateTime.SelectedItem = "EarliestDate$"
                                                          bar = {w.trbTime.Minimum, w.trbTime.Maximum, w.cboDays.SelectedIndex}
+                                                         w.dtpStartTime.Value = #1/1/2026#
+                                                         w.dtpEndTime.Value = #1/1/2026#
+                                                         w.dtpStartDate.Value = #1/6/2026#
+                                                         w.dtpEndDate.Value = #1/8/2026#
+                                                         bar = bar.Concat({w.trbTime.Minimum, w.trbTime.Maximum}).ToArray()
                                                          Harness.Press(w, "Finish")
                                                      End Sub)
         Dim today = CInt(Date.Today.ToOADate) * 1440
-        Assert.Equal({today, today, 0}, bar)
+        ' with Days at 0 the dates picked next rebuild the bar too
+        Assert.Equal({today, today, 0, CInt(#1/6/2026#.ToOADate) * 1440, CInt(#1/8/2026#.ToOADate) * 1440}, bar)
     End Sub
 
     <Fact>
@@ -153,7 +208,8 @@ Public Class WizardTests
 
     <Fact>
     Public Sub QueryBuildValueOfATextDateColumnCountsTheIncidentsOfThatDay()
-        Dim h As New Harness({"1", "1", "Theft", "1", "2026-01-07 09:00", ""}, {"2", "1", "Theft", "1", "2026-01-07 10:00", ""}, {"3", "1", "Theft", "1", "2026-01-08 09:00", ""})
+        Dim h As New Harness({"1", "1", "Theft", "1", "2026-01-07 09:00", ""}, {"2", "1", "Theft", "1", "2026-01-07 10:00", ""}, {"3", "1", "Theft", "1", "2026-01-08 09:00", ""},
+                             {"4", "1", "Theft", "1", "2026-01-07 13:00", ""})
         Dim seen As New List(Of String)
         h.Click("Crime Analysis Wizard/Periodic Chart...",
                 Sub(f)
@@ -176,7 +232,8 @@ Public Class WizardTests
                     Harness.Press(q, "Apply")
                     Harness.Press(q, "Close")
                 End Sub)
-        Assert.Equal({"3 values", "2 items"}, seen)
+        ' the afternoon incident counts on its own day
+        Assert.Equal({"4 values", "3 items"}, seen)
     End Sub
 
     <Fact>
@@ -202,6 +259,62 @@ Public Class WizardTests
         Assert.Equal(0.5, chart.GetFlt(0, 0, "Incidents#"))
         chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=13 and Day$='MONDAY'")
         Assert.Equal(0.027027, chart.GetFlt(0, 0, "Incidents#"))
+    End Sub
+
+    <Fact>
+    Public Sub ChartsCountAnIncidentWithinOneHourOnceAndLeaveOutAnUnreadableDate()
+        ' X Wed 7th 08:15-08:45; Y with no dates
+        Dim h As New Harness({"0", "0", "Theft", "2", "2026-01-07 08:15", "2026-01-07 08:45"}, {"0", "0", "Theft", "2", "", ""})
+        Dim slot = Function(document As Integer)
+                       Dim chart As New MapModeller(h.App, h.App.Documents(document))
+                       chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=9 and Day$='WEDNESDAY'")
+                       Return chart.GetFlt(0, 0, "Incidents#")
+                   End Function
+        h.Click("Crime Analysis Wizard/Periodic Chart...", Sub(f)
+                                                               Dim w = CType(f, CrimeWizard)
+                                                               Harness.Press(w, "Next >")
+                                                               w.cboDateTimeC.SelectedItem = "EarliestDate$"
+                                                               Harness.Press(w, "Next >")
+                                                               Harness.Press(w, "Next >")
+                                                               Harness.Press(w, "Finish")
+                                                           End Sub)
+        h.Click("Crime Analysis Wizard/Periodic Chart...", Sub(f)
+                                                               Dim w = CType(f, CrimeWizard)
+                                                               Harness.Press(w, "Next >")
+                                                               w.optAoristic.Checked = True
+                                                               w.CheckBox1.Checked = False
+                                                               w.cboEarliestC.SelectedItem = "Earliest#"
+                                                               w.cboLatestC.SelectedItem = "Latest#"
+                                                               Harness.Press(w, "Next >")
+                                                               Harness.Press(w, "Next >")
+                                                               Harness.Press(w, "Finish")
+                                                           End Sub)
+        Assert.Equal({1.0, 1.0}, {slot(1), slot(2)})
+    End Sub
+
+    <Fact>
+    Public Sub QueryBuildLeavesTheRedNoticeRowsOutOfTheFormula()
+        Dim h = Incidents()
+        h.AddOverlay("Reports", {"X#" & vbTab & "Y#" & vbTab & "ReportDate#"}.Concat(Enumerable.Range(0, 300).Select(Function(n) "1" & vbTab & "1" & vbTab & (46000 + n))).ToArray())
+        Dim formula = ""
+        h.Click("Crime Analysis Wizard/Periodic Chart...",
+                Sub(f)
+                    CType(f, CrimeWizard).lsPeriodicOverlays.SelectedIndex = 1
+                    CType(f, CrimeWizard).btnBuild.PerformClick()
+                    Harness.Press(f, "Cancel")
+                End Sub,
+                Sub(f)
+                    Dim q = CType(f, QueryBuild)
+                    q.lstColumns.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(1).Text = "ReportDate#").Selected = True
+                    Harness.Raise(q.lstColumns, "OnClick")
+                    q.btnAddColumn.PerformClick()
+                    q.lvwValues.Items(0).Selected = True
+                    Harness.Raise(q.lvwValues, "OnClick")
+                    q.btnAddValue.PerformClick()
+                    formula = q.txtVal1.Text
+                    Harness.Press(q, "Close")
+                End Sub)
+        Assert.Equal("", formula)
     End Sub
 
     <Fact>
