@@ -976,7 +976,7 @@ Public Class fclsPeriodic
             ' A formula can be saved under a new name when no property filter exists yet.
             If found Or SaveForm.Formula <> "" Then
 
-                ' a property filter was found, so add it to the form
+                ' show the form with the property filters found, if any
                 SaveForm.ShowDialog(Me)
 
                 ' After saving, the box is replaced with the formula stored under the chosen name.
