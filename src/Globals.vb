@@ -72,16 +72,18 @@ Public Module Globals
     Public Function RoundUp(ByVal DateTime As Double, ByVal Rounding As Double) As Double
         Dim Md As Double
         ' Always moves up a full step, even from an exact multiple. With step 0.5, 7.2 gives 7.5
-        ' and 7.0 also gives 7.5. Int floors, so -1.2 gives -1.0. Rounding must be non-zero.
-        Md = Microsoft.VisualBasic.Int(DateTime / Rounding) * Rounding + Rounding
+        ' and 7.0 also gives 7.5. Int floors, so -1.2 gives -1.0. Rounding must be non-zero. The
+        ' quotient is rounded first, so a time on the hour that divides to just under a whole
+        ' number is taken as that number.
+        Md = Microsoft.VisualBasic.Int(Math.Round(DateTime / Rounding, 9)) * Rounding + Rounding
         Return Md
     End Function
 
     Public Function RoundDown(ByVal DateTime As Double, ByVal Rounding As Double) As Double
         Dim Md As Double
         ' Floors to a multiple of Rounding. With step 0.5, 7.2 gives 7.0. Because Int floors, -1.2
-        ' gives -1.5.
-        Md = Microsoft.VisualBasic.Int(DateTime / Rounding) * Rounding
+        ' gives -1.5. The quotient is rounded first, as in RoundUp.
+        Md = Microsoft.VisualBasic.Int(Math.Round(DateTime / Rounding, 9)) * Rounding
         Return Md
     End Function
 

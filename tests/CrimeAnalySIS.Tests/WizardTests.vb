@@ -263,11 +263,12 @@ Public Class WizardTests
 
     <Fact>
     Public Sub ChartsCountAnIncidentWithinOneHourOnceAndLeaveOutAnUnreadableDate()
-        ' X Wed 7th 08:15-08:45; Y with no dates
-        Dim h As New Harness({"0", "0", "Theft", "2", "2026-01-07 08:15", "2026-01-07 08:45"}, {"0", "0", "Theft", "2", "", ""})
-        Dim slot = Function(document As Integer)
+        ' X Wed 7th 08:15-08:45; Y with no dates; Z Fri 9th 22:00-Mon 12th 02:00
+        Dim h As New Harness({"0", "0", "Theft", "2", "2026-01-07 08:15", "2026-01-07 08:45"}, {"0", "0", "Theft", "2", "", ""},
+                             {"0", "0", "Theft", "2", "2026-01-09 22:00", "2026-01-12 02:00"})
+        Dim slot = Function(document As Integer, formula As String)
                        Dim chart As New MapModeller(h.App, h.App.Documents(document))
-                       chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), "TimeSlot&=9 and Day$='WEDNESDAY'")
+                       chart.OpenFormulaItem(chart.GetInt(5, 2, "_nDataset&"), formula)
                        Return chart.GetFlt(0, 0, "Incidents#")
                    End Function
         h.Click("Crime Analysis Wizard/Periodic Chart...", Sub(f)
@@ -289,7 +290,9 @@ Public Class WizardTests
                                                                Harness.Press(w, "Next >")
                                                                Harness.Press(w, "Finish")
                                                            End Sub)
-        Assert.Equal({1.0, 1.0}, {slot(1), slot(2)})
+        Dim x = "TimeSlot&=9 and Day$='WEDNESDAY'"
+        ' Z's 53 hours fill Saturday and Sunday, a 53rd an hour
+        Assert.Equal({1.0, 1.0, 0.018868, 0.018868}, {slot(1, x), slot(2, x), slot(2, "TimeSlot&=1 and Day$='SATURDAY'"), slot(2, "TimeSlot&=24 and Day$='SUNDAY'")})
     End Sub
 
     <Fact>
