@@ -325,11 +325,8 @@ Public Class QueryBuild
         If txtCol22.BackColor = Color.AliceBlue Then
             txtCol22.Text = sCol1
             If sCol1.EndsWith("$") And sCol1.Contains("Date") Then
-                ' Text date columns are converted from characters 1-2, 4-5 and 7-10, the day number
-                ' of text laid out as dd/mm/yyyy; the time of day is left out.
-                txtCol2.Text = "Round(CvDate(Val(Mid(" & sCol1 & ", 7,4)), " & _
-                "Val(Mid(" & sCol1 & ", 4, 2)), Val(Left(" & sCol1 & ", 2))," & _
-                "0,0,0),0)"
+                ' Text date columns are compared by their day number.
+                txtCol2.Text = "Round(" & TextDateDay(sCol1) & ",0)"
                 txtCol22.Text = sCol1
                 dtpInsertDate.Visible = True
                 dtpInsertDate.Enabled = True
@@ -346,9 +343,7 @@ Public Class QueryBuild
             Return
         End If
         If sCol1.EndsWith("$") And sCol1.Contains("Date") Then
-            txtCol1.Text = "Round(CvDate(Val(Mid(" & sCol1 & ", 7,4)), " & _
-            "Val(Mid(" & sCol1 & ", 4, 2)), Val(Left(" & sCol1 & ", 2))," & _
-            "0,0,0),0)"
+            txtCol1.Text = "Round(" & TextDateDay(sCol1) & ",0)"
             txtCol11.Text = sCol1
             dtpInsertDate.Visible = True
             dtpInsertDate.Enabled = True

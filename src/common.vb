@@ -27,4 +27,12 @@ Public Module common
         Return "REAL"
     End Function
 
+    ''' <summary>
+    ''' The day number of a text date column laid out as dd/mm/yyyy: characters 1-2 are the day,
+    ''' 4-5 the month and 7-10 the year. The time of day is left out.
+    ''' </summary>
+    Public Function TextDateDay(ByVal column As String) As String
+        Return "CvDate(Val(Mid(" & column & ", 7,4)), Val(Mid(" & column & ", 4, 2)), Val(Left(" & column & ", 2)),0,0,0)"
+    End Function
+
 End Module

@@ -436,7 +436,7 @@ Public Class fclsPeriodic
         If cboBetweenDateTimeCols.SelectedIndex >= 0 Then
             ' A text column is read as dd/mm/yyyy and compared by its day number.
             Dim lsColumn As String = cboBetweenDateTimeCols.Text
-            If lsColumn.EndsWith("$") Then lsColumn = "CvDate(Val(Mid(" & lsColumn & ", 7,4)), Val(Mid(" & lsColumn & ", 4, 2)), Val(Left(" & lsColumn & ", 2)),0,0,0)"
+            If lsColumn.EndsWith("$") Then lsColumn = TextDateDay(lsColumn)
 
             'construct the query formula, default to be ("Column Name" >= "Start Date" And "Column Name" <= "End Date")
             '1. encompass the entire query with parenthesis
@@ -499,7 +499,7 @@ Public Class fclsPeriodic
         If cboLastXDaysCols.SelectedIndex >= 0 And Integer.TryParse(cboPastNumOfDays.Text, lnValue) Then
             ' A text column is read as dd/mm/yyyy and compared by its day number.
             Dim lsColumn As String = cboLastXDaysCols.Text
-            If lsColumn.EndsWith("$") Then lsColumn = "CvDate(Val(Mid(" & lsColumn & ", 7,4)), Val(Mid(" & lsColumn & ", 4, 2)), Val(Left(" & lsColumn & ", 2)),0,0,0)"
+            If lsColumn.EndsWith("$") Then lsColumn = TextDateDay(lsColumn)
 
             'construct the query formula for last days
             'we want to determine from todays date what X days in the past and find all the records based on this date
@@ -704,10 +704,9 @@ Public Class fclsPeriodic
             ' Contains("Date") is case-sensitive, so only column names with that exact spelling
             ' get the date expression.
             If strFormula.EndsWith("$") And strFormula.Contains("Date") Then
-                ' The text column is read as the fixed layout dd/mm/yyyy: characters 1-2 are the
-                ' day, 4-5 the month and 7-10 the year. The time of day is left out, so the day
-                ' number matches the Round(n,0) values written by dtpInsertDate_ValueChanged.
-                txtCol2.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),0,0,0),0)"
+                ' The text column's day number, which matches the Round(n,0) values written by
+                ' dtpInsertDate_ValueChanged.
+                txtCol2.Text = "Round(" & TextDateDay(strFormula) & ",0)"
                 txtCol22.Text = strFormula
                 dtpInsertDate.Enabled = True
             Else
@@ -720,7 +719,7 @@ Public Class fclsPeriodic
         Else
 
             If strFormula.EndsWith("$") And strFormula.Contains("Date") Then
-                txtCol1.Text = "Round(CvDate(Val(Mid(" & strFormula & ", 7,4)), Val(Mid(" & strFormula & ", 4, 2)), Val(Left(" & strFormula & ", 2)),0,0,0),0)"
+                txtCol1.Text = "Round(" & TextDateDay(strFormula) & ",0)"
                 txtCol11.Text = strFormula
                 dtpInsertDate.Enabled = True
             Else

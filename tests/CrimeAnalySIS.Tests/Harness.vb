@@ -26,13 +26,8 @@ Public Class Harness
             Dim l = If(r(5) = "", Nothing, CType(Date.ParseExact(r(5), "yyyy-MM-dd HH:mm", CultureInfo.InvariantCulture), Date?))
             lines.Add(String.Join(vbTab, {r(0), r(1), r(2), r(3), Num(e), Num(l), Text(e), Text(l), Iso(e), Iso(l)}))
         Next
-        Dim folder = Path.Combine(Path.GetTempPath(), "crimetests" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Dim file = Path.Combine(folder, "Incidents.txt")
-        IO.File.WriteAllLines(file, lines)
-        Dim map As New SisDocument
-        map.Import(file, 0)
-        App = New SisApplication(map)
+        App = New SisApplication(New SisDocument)
+        AddOverlay("Incidents", lines.ToArray())
         Dim addIn As New Loader(App)
     End Sub
 
