@@ -263,7 +263,7 @@ Public Class Loader
     Private Sub EditQueryWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         ' Binds the shared SIS to the clicked modeller before the wizard runs. The order
         ' matters, because the wizard reads Loader.SIS.
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         Int_CrimeWizard(0)
         ' ShowDialog is modal, so disposal waits until the wizard closes. Clearing SIS
         ' afterwards makes the next read take over a fresh modeller, not reuse a disposed one.
@@ -272,26 +272,26 @@ Public Class Loader
     End Sub
 
     Private Sub PeriodicWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         Int_CrimeWizard(3)
         SIS.Dispose()
         SIS = Nothing
     End Sub
     Private Sub HotspotsWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         Int_CrimeWizard(4)
         SIS.Dispose()
         SIS = Nothing
     End Sub
 
     Private Sub TemporalTimelineWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         Int_CrimeWizard(2)
         SIS.Dispose()
         SIS = Nothing
     End Sub
     Private Sub TemporalAoristicWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         Int_CrimeWizard(1)
         SIS.Dispose()
         SIS = Nothing
@@ -300,20 +300,20 @@ Public Class Loader
     Private Sub TemporalTimelineClassicHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         ' The same bind, run, dispose and clear sequence as the wizard handlers, applied to
         ' the classic dialogs.
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         btnTimeline_Click(sender, e)
         SIS.Dispose()
         SIS = Nothing
     End Sub
     Private Sub TemporalAoristicClassicHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         btnTemporal_Click(sender, e)
         SIS.Dispose()
         SIS = Nothing
     End Sub
 
     Private Sub PeriodicAndHotspotsClassicHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
-        SIS = CType(e.MapModeller, Cadcorp.SIS.GisLink.Library.MapModeller)
+        SIS = e.MapModeller
         btnPeriod_Click(sender, e)
         SIS.Dispose()
         SIS = Nothing
@@ -417,9 +417,9 @@ Public Class Loader
         'if you are using a debugger in VS to look at your code want to run against GISLink.
         'Essentially when this button is pressed it will launch a VS Debugger. Then (with this button action) you can orientate yourself to your code by setting any breakpoints.
         Debugger.Launch()
-        ' Releases the MapManager that came with this click, because the button does no map
+        ' Releases the MapModeller that came with this click, because the button does no map
         ' work.
-        e.MapManager.Dispose()
+        e.MapModeller.Dispose()
     End Sub
 
 End Class

@@ -25,13 +25,6 @@ Namespace Cadcorp.SIS.GisLink.Library
         Public Sub New(ByVal modeller As MapModeller)
             MapModeller = modeller
         End Sub
-
-        ''' <summary>The modeller that came with the click, under the name the debugger button uses.</summary>
-        Public ReadOnly Property MapManager As MapModeller
-            Get
-                Return MapModeller
-            End Get
-        End Property
     End Class
 
     Public Class SisTriggerArgs
