@@ -48,7 +48,7 @@ Partial Public Class CrimeWizard
         Dim Filter As New QueryBuild(lsPeriodicOverlays.SelectedIndex)
         Filter.ShowDialog(Me)
 
-        rtbFormula.Text = Filter.sQueryFiltyer
+        rtbFormula.Text = Filter.sQueryFilter
 
     End Sub
 

@@ -107,7 +107,7 @@ Public Class Loader
     Private Sub CreateDaysTheme(ByVal PeriodArray As Integer(,))
         Dim MinVal As Integer
         Dim MaxVal As Integer
-        Dim Spilt As Double
+        Dim Interval As Double
         Dim i As Integer
 
         MinVal = PeriodArray(0, 0)
@@ -121,14 +121,14 @@ Public Class Loader
             End If
         Next i
 
-        ' Example: min 2, max 11 gives Spilt 3.0, so the band lower bounds are 2, 5 and 8. If
-        ' every count is equal, Spilt is 0 and all three bounds coincide.
-        Spilt = (MaxVal - MinVal) / 3
+        ' Example: min 2, max 11 gives Interval 3.0, so the band lower bounds are 2, 5 and 8. If
+        ' every count is equal, Interval is 0 and all three bounds coincide.
+        Interval = (MaxVal - MinVal) / 3
 
         SIS.CreateRangeTheme("NumIncidents&", 3)
         SIS.SetFlt(14, 0, "_value#", MinVal)
-        SIS.SetFlt(14, 1, "_value#", MinVal + Spilt)
-        SIS.SetFlt(14, 2, "_value#", MinVal + (Spilt * 2))
+        SIS.SetFlt(14, 1, "_value#", MinVal + Interval)
+        SIS.SetFlt(14, 2, "_value#", MinVal + (Interval * 2))
 
         ' One pen and brush per band, lowest band first, matching the order of the values set
         ' above.
@@ -151,7 +151,7 @@ Public Class Loader
     Private Sub CreateSlotsTheme(ByVal PeriodArray As Integer(,))
         Dim MinVal As Integer
         Dim MaxVal As Integer
-        Dim Spilt As Double
+        Dim Interval As Double
         Dim j, i As Integer
 
         ' The minimum starts from column 0, which the loop below never visits.
@@ -168,12 +168,12 @@ Public Class Loader
             Next i
         Next j
 
-        Spilt = (MaxVal - MinVal) / 3
+        Interval = (MaxVal - MinVal) / 3
 
         SIS.CreateRangeTheme("NumIncidents&", 3)
         SIS.SetFlt(14, 0, "_value#", MinVal)
-        SIS.SetFlt(14, 1, "_value#", MinVal + Spilt)
-        SIS.SetFlt(14, 2, "_value#", MinVal + (Spilt * 2))
+        SIS.SetFlt(14, 1, "_value#", MinVal + Interval)
+        SIS.SetFlt(14, 2, "_value#", MinVal + (Interval * 2))
 
         SIS.SetStr(14, 0, "_pen$", "P_SOLID_0:0:0_0_0")
         SIS.SetStr(14, 0, "_brush$", "B_ST_128:255:128_255:255:255")

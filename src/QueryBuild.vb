@@ -18,7 +18,7 @@ Public Class QueryBuild
     ''' Returns the formula box text. After Close this is the last applied formula, or the formula
     ''' as it was at load.
     ''' </summary>
-    Public ReadOnly Property sQueryFiltyer() As String
+    Public ReadOnly Property sQueryFilter() As String
         Get
             Return rtbFormula.Text
         End Get

@@ -35,7 +35,7 @@ Partial Class fclsPeriodic
         Me.btnClearBetweenDatesQuery = New System.Windows.Forms.Button()
         Me.cboAndOrBetweenDates = New System.Windows.Forms.ComboBox()
         Me.cboBetweenDateTimeCols = New System.Windows.Forms.ComboBox()
-        Me.dtpBetweeenDate2 = New System.Windows.Forms.DateTimePicker()
+        Me.dtpBetweenDate2 = New System.Windows.Forms.DateTimePicker()
         Me.LabelAnd = New System.Windows.Forms.Label()
         Me.dtpBetweenDate1 = New System.Windows.Forms.DateTimePicker()
         Me.cboAndOr2ndGeneralQuery = New System.Windows.Forms.ComboBox()
@@ -114,7 +114,7 @@ Partial Class fclsPeriodic
         Me.GroupBox1.Controls.Add(Me.btnClearBetweenDatesQuery)
         Me.GroupBox1.Controls.Add(Me.cboAndOrBetweenDates)
         Me.GroupBox1.Controls.Add(Me.cboBetweenDateTimeCols)
-        Me.GroupBox1.Controls.Add(Me.dtpBetweeenDate2)
+        Me.GroupBox1.Controls.Add(Me.dtpBetweenDate2)
         Me.GroupBox1.Controls.Add(Me.LabelAnd)
         Me.GroupBox1.Controls.Add(Me.dtpBetweenDate1)
         Me.GroupBox1.Controls.Add(Me.cboAndOr2ndGeneralQuery)
@@ -264,14 +264,14 @@ Partial Class fclsPeriodic
         Me.cboBetweenDateTimeCols.Size = New System.Drawing.Size(126, 21)
         Me.cboBetweenDateTimeCols.TabIndex = 41
         '
-        'dtpBetweeenDate2
+        'dtpBetweenDate2
         '
-        Me.dtpBetweeenDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.dtpBetweeenDate2.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        Me.dtpBetweeenDate2.Location = New System.Drawing.Point(317, 369)
-        Me.dtpBetweeenDate2.Name = "dtpBetweeenDate2"
-        Me.dtpBetweeenDate2.Size = New System.Drawing.Size(88, 20)
-        Me.dtpBetweeenDate2.TabIndex = 40
+        Me.dtpBetweenDate2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.dtpBetweenDate2.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.dtpBetweenDate2.Location = New System.Drawing.Point(317, 369)
+        Me.dtpBetweenDate2.Name = "dtpBetweenDate2"
+        Me.dtpBetweenDate2.Size = New System.Drawing.Size(88, 20)
+        Me.dtpBetweenDate2.TabIndex = 40
         '
         'LabelAnd
         '
@@ -926,7 +926,7 @@ Partial Class fclsPeriodic
     Friend WithEvents cboAndOr2ndGeneralQuery As System.Windows.Forms.ComboBox
     Friend WithEvents LabelBetweenDates As System.Windows.Forms.Label
     Friend WithEvents cboBetweenDateTimeCols As System.Windows.Forms.ComboBox
-    Friend WithEvents dtpBetweeenDate2 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpBetweenDate2 As System.Windows.Forms.DateTimePicker
     Friend WithEvents LabelAnd As System.Windows.Forms.Label
     Friend WithEvents dtpBetweenDate1 As System.Windows.Forms.DateTimePicker
     Friend WithEvents cboAndOrBetweenDates As System.Windows.Forms.ComboBox

@@ -461,14 +461,14 @@ Public Class fclsPeriodic
                 '8. Complete the Value part
                 loStringBuilder.Append(" <= ")
                 loStringBuilder.Append(Chr(34))
-                loStringBuilder.Append(dtpBetweeenDate2.Value.ToShortDateString)
+                loStringBuilder.Append(dtpBetweenDate2.Value.ToShortDateString)
                 loStringBuilder.Append(Chr(34))
 
             Else
 
                 '9. Convert to actual date values and ignore Time of day including the time string since the date portion is injected in front.
                 Dim loDateValue1 As DateTime = GetDateTime(dtpBetweenDate1.Value.ToString)
-                Dim loDateValue2 As DateTime = GetDateTime(dtpBetweeenDate2.Value.ToString)
+                Dim loDateValue2 As DateTime = GetDateTime(dtpBetweenDate2.Value.ToString)
                 '5. Begin first date phrase.
                 loStringBuilder.Append(loDateValue1.Date.ToOADate.ToString)
 
@@ -1775,7 +1775,7 @@ Public Class fclsPeriodic
 
     End Sub
 
-    Private Sub dtpBetweeenDate2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpBetweeenDate2.ValueChanged
+    Private Sub dtpBetweenDate2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpBetweenDate2.ValueChanged
 
         If cboBetweenDateTimeCols.SelectedIndex >= 0 Then
             WriteFormula()

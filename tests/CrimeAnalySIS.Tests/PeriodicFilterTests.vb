@@ -70,7 +70,7 @@ Public Class PeriodicFilterTests
                                                  Dim p = CType(f, fclsPeriodic)
                                                  p.cboBetweenDateTimeCols.SelectedItem = column
                                                  p.dtpBetweenDate1.Value = #1/7/2026#
-                                                 p.dtpBetweeenDate2.Value = #1/8/2026#
+                                                 p.dtpBetweenDate2.Value = #1/8/2026#
                                                  counted = Count(p)
                                                  f.Close()
                                              End Sub)
