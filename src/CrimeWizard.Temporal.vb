@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Partial Public Class CrimeWizard
     Inherits System.Windows.Forms.Form
 
-#Region " 4. Temporal "
+#Region " Temporal "
 
     Private Sub DoDefinedTime()
         Dim iPointOverlay As Integer
