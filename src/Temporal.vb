@@ -123,13 +123,13 @@ Public Class Temporal
         Dim sLatest As String = cboLatest.Text
         SIS.SetInt(4, 0, "_bRedraw&", 0) ' No more screen updates
         SIS.SetInt(7, 0, "_bSuppressUndo&", 0)
-        Dim sFormatedDateTime As String
+        Dim sNotes As String
         Dim iRow As Integer
         For iRow = 0 To SIS.GetListSize("Incidents") - 1
             ' Indexed 0 = Sunday to 6 = Saturday, matching both DayOfWeek and the order of
             ' cboDay3's items, so SelectedIndex can index it directly.
             Dim daytimes(6) As Double
-            Dim isoneDay As Boolean = False
+            Dim isTimeSpan24 As Boolean = False
             ' If reading or parsing the dates fails, the row is written with probability -1.
             Try
                 SIS.OpenList("Incidents", iRow)
@@ -152,11 +152,6 @@ Public Class Temporal
 
                 Dim deEarliest As DateTime = Date.FromOADate(fEarliest)
                 Dim deLatest As DateTime = Date.FromOADate(fLatest)
-
-                Dim dHoursEarliest As Double = deEarliest.Hour
-                Dim dHoursLatest As Double = deLatest.Hour
-                Dim dDecinmalEarliest As Double = CDbl(deEarliest.Minute) / 60
-                Dim dDecimalLatest As Double = CDbl(deLatest.Minute) / 60
 
                 Dim nDayOfWeekEarliest As Integer = deEarliest.DayOfWeek
                 Dim nDayOfWeekLatest As Integer = deLatest.DayOfWeek
@@ -186,15 +181,15 @@ Public Class Temporal
                 End If
 
                 If colTimeSpan.TotalHours > 24 Then
-                    isoneDay = True
+                    isTimeSpan24 = True
                 Else
-                    isoneDay = False
+                    isTimeSpan24 = False
                 End If
             Catch ex As Exception
                 daytimes(shtDay) = -1
             End Try
             ' VB converts True to -1 here, which is the value the No24 filter selects.
-            SIS.SetInt(0, 0, "bTimeSpan24&", isoneDay)
+            SIS.SetInt(0, 0, "bTimeSpan24&", isTimeSpan24)
             ' Values above 1 are stored as -1 so they join the Negative band and are not removed
             ' by the probability filter.
             If daytimes(shtDay) > 1 Then
@@ -224,9 +219,9 @@ Public Class Temporal
                 SIS.Delete("No24Set")
             End If
         End If
-        sFormatedDateTime = "Probabilities" & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "on " & sThisDay
-        SIS.SetStr(5, Overlay, "_notes$", sFormatedDateTime)
+        sNotes = "Probabilities" & vbNewLine
+        sNotes = sNotes & "on " & sThisDay
+        SIS.SetStr(5, Overlay, "_notes$", sNotes)
         CreateRangeTheme(Overlay, 1, 6, "Specified Day")
         SIS.SetInt(4, 0, "_bRedraw&", TRUE)
         SIS.SetInt(7, 0, "_bSuppressUndo&", TRUE)
@@ -253,11 +248,11 @@ Public Class Temporal
         End If
 
         Dim result As Double
-        Dim sFormatedDateTime As String
+        Dim sNotes As String
         Dim iRow As Integer
         For iRow = 0 To SIS.GetListSize("Incidents") - 1
             SIS.OpenList("Incidents", iRow)
-            Dim HoursInConst As Double = 0
+            Dim fProbability As Double = 0
             Dim isTimeSpan24 As Boolean = False
 
             Try
@@ -289,73 +284,73 @@ Public Class Temporal
 
                 ' Whole days from the earliest time to the midnight that starts the latest date.
                 ' Example: Mon 18:00 to Wed 06:00 gives 1 day 6 hours, so 1.
-                Dim iDayOfWeekEarliest As Integer = DaySpan.Days
+                Dim nWholeDays As Integer = DaySpan.Days
 
-                Dim HoursBetween0and1 As Integer = Int(dEarliestHour)
-                Dim HoursBetween22and23 As Integer = Int(dLatestHour)
+                Dim nWindowStartHour As Integer = Int(dEarliestHour)
+                Dim nWindowEndHour As Integer = Int(dLatestHour)
 
                 Dim TimePartsDiff As Double = TimeSpan.TotalHours
                 Dim TimePartsEarliest As Double = deEarliest.Hour + deEarliest.Minute / 60
                 Dim TimePartsLatest As Double = deLatest.Hour + deLatest.Minute / 60
                 If TimeSpan.Ticks < 0 Then
-                    HoursInConst = -1
+                    fProbability = -1
                 ElseIf Int(fEarliest) = Int(fLatest) Then
                     ' Same-day case: overlap of the incident with the window, divided by the
                     ' incident's length in hours. Example: incident 20:00 to 23:00 with window 21
                     ' to 22 gives 1/3; window 19 to 24 gives 1.
-                    If HoursBetween0and1 >= TimePartsEarliest And HoursBetween22and23 <= TimePartsLatest Then
-                        HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 >= TimePartsLatest Then
-                        HoursInConst = 1
-                    ElseIf HoursBetween0and1 >= TimePartsLatest Or HoursBetween22and23 <= TimePartsEarliest Then
-                        HoursInConst = 0
-                    ElseIf HoursBetween0and1 < TimePartsEarliest And HoursBetween22and23 <= TimePartsLatest Then
-                        HoursInConst = (HoursBetween22and23 - TimePartsEarliest) / TimePartsDiff
-                    ElseIf HoursBetween22and23 > TimePartsLatest And HoursBetween0and1 >= TimePartsEarliest Then
-                        HoursInConst = (TimePartsLatest - HoursBetween0and1) / TimePartsDiff
+                    If nWindowStartHour >= TimePartsEarliest And nWindowEndHour <= TimePartsLatest Then
+                        fProbability = (nWindowEndHour - nWindowStartHour) / TimePartsDiff
+                    ElseIf nWindowStartHour <= TimePartsEarliest And nWindowEndHour >= TimePartsLatest Then
+                        fProbability = 1
+                    ElseIf nWindowStartHour >= TimePartsLatest Or nWindowEndHour <= TimePartsEarliest Then
+                        fProbability = 0
+                    ElseIf nWindowStartHour < TimePartsEarliest And nWindowEndHour <= TimePartsLatest Then
+                        fProbability = (nWindowEndHour - TimePartsEarliest) / TimePartsDiff
+                    ElseIf nWindowEndHour > TimePartsLatest And nWindowStartHour >= TimePartsEarliest Then
+                        fProbability = (TimePartsLatest - nWindowStartHour) / TimePartsDiff
                     End If
                 ElseIf TimePartsLatest >= TimePartsEarliest Then
                     ' The latest time of day is not before the earliest: each calendar day crossed
                     ' adds one whole window, and the hours from the earliest to the latest time of
                     ' day add their overlap with it. Example: Mon 18:00 to Tue 20:00 with window 19
                     ' to 20 gives (1 + 1) / 26.
-                    HoursInConst = ((Int(fLatest) - Int(fEarliest)) * (HoursBetween22and23 - HoursBetween0and1) + Math.Max(0, Math.Min(HoursBetween22and23, TimePartsLatest) - Math.Max(HoursBetween0and1, TimePartsEarliest))) / TimePartsDiff
-                ElseIf iDayOfWeekEarliest = 0 Then
-                    If HoursBetween22and23 <= TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
-                        HoursInConst = 0
-                    ElseIf HoursBetween0and1 >= TimePartsEarliest And HoursBetween22and23 <= 24 Then
-                        HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween22and23 < TimePartsLatest And HoursBetween0and1 >= 0 Then
-                        HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 > TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
-                        HoursInConst = (HoursBetween22and23 - TimePartsEarliest) / TimePartsDiff
-                    ElseIf HoursBetween0and1 < TimePartsLatest And HoursBetween22and23 > TimePartsEarliest Then
-                        HoursInConst = (TimePartsLatest - HoursBetween0and1 + (HoursBetween22and23 - TimePartsEarliest)) / TimePartsDiff
-                    ElseIf HoursBetween0and1 < TimePartsLatest Then
-                        HoursInConst = (TimePartsLatest - HoursBetween0and1) / TimePartsDiff
+                    fProbability = ((Int(fLatest) - Int(fEarliest)) * (nWindowEndHour - nWindowStartHour) + Math.Max(0, Math.Min(nWindowEndHour, TimePartsLatest) - Math.Max(nWindowStartHour, TimePartsEarliest))) / TimePartsDiff
+                ElseIf nWholeDays = 0 Then
+                    If nWindowEndHour <= TimePartsEarliest And nWindowStartHour >= TimePartsLatest Then
+                        fProbability = 0
+                    ElseIf nWindowStartHour >= TimePartsEarliest And nWindowEndHour <= 24 Then
+                        fProbability = (nWindowEndHour - nWindowStartHour) / TimePartsDiff
+                    ElseIf nWindowEndHour < TimePartsLatest And nWindowStartHour >= 0 Then
+                        fProbability = (nWindowEndHour - nWindowStartHour) / TimePartsDiff
+                    ElseIf nWindowStartHour <= TimePartsEarliest And nWindowEndHour > TimePartsEarliest And nWindowStartHour >= TimePartsLatest Then
+                        fProbability = (nWindowEndHour - TimePartsEarliest) / TimePartsDiff
+                    ElseIf nWindowStartHour < TimePartsLatest And nWindowEndHour > TimePartsEarliest Then
+                        fProbability = (TimePartsLatest - nWindowStartHour + (nWindowEndHour - TimePartsEarliest)) / TimePartsDiff
+                    ElseIf nWindowStartHour < TimePartsLatest Then
+                        fProbability = (TimePartsLatest - nWindowStartHour) / TimePartsDiff
                     End If
                 Else
-                    If HoursBetween22and23 <= TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
-                        HoursInConst = 0
-                    ElseIf HoursBetween0and1 >= TimePartsEarliest And HoursBetween22and23 <= 24 Then
-                        HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween22and23 < TimePartsLatest And HoursBetween0and1 >= 0 Then
-                        HoursInConst = (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff
-                    ElseIf HoursBetween0and1 <= TimePartsEarliest And HoursBetween22and23 > TimePartsEarliest And HoursBetween0and1 >= TimePartsLatest Then
-                        HoursInConst = (HoursBetween22and23 - TimePartsEarliest) / TimePartsDiff
-                    ElseIf HoursBetween0and1 < TimePartsLatest And HoursBetween22and23 > TimePartsEarliest Then
-                        HoursInConst = (TimePartsLatest - HoursBetween0and1 + (HoursBetween22and23 - TimePartsEarliest)) / TimePartsDiff
-                    ElseIf HoursBetween0and1 < TimePartsLatest Then
-                        HoursInConst = (TimePartsLatest - HoursBetween0and1) / TimePartsDiff
+                    If nWindowEndHour <= TimePartsEarliest And nWindowStartHour >= TimePartsLatest Then
+                        fProbability = 0
+                    ElseIf nWindowStartHour >= TimePartsEarliest And nWindowEndHour <= 24 Then
+                        fProbability = (nWindowEndHour - nWindowStartHour) / TimePartsDiff
+                    ElseIf nWindowEndHour < TimePartsLatest And nWindowStartHour >= 0 Then
+                        fProbability = (nWindowEndHour - nWindowStartHour) / TimePartsDiff
+                    ElseIf nWindowStartHour <= TimePartsEarliest And nWindowEndHour > TimePartsEarliest And nWindowStartHour >= TimePartsLatest Then
+                        fProbability = (nWindowEndHour - TimePartsEarliest) / TimePartsDiff
+                    ElseIf nWindowStartHour < TimePartsLatest And nWindowEndHour > TimePartsEarliest Then
+                        fProbability = (TimePartsLatest - nWindowStartHour + (nWindowEndHour - TimePartsEarliest)) / TimePartsDiff
+                    ElseIf nWindowStartHour < TimePartsLatest Then
+                        fProbability = (TimePartsLatest - nWindowStartHour) / TimePartsDiff
                     End If
                     ' Each counted whole day adds one full window's length on top of the partial
                     ' overlap found above. Example: window 21 to 22 with a 30 hour span adds 1/30
                     ' per counted day.
-                    HoursInConst = iDayOfWeekEarliest * (HoursBetween22and23 - HoursBetween0and1) / TimePartsDiff + HoursInConst
+                    fProbability = nWholeDays * (nWindowEndHour - nWindowStartHour) / TimePartsDiff + fProbability
                 End If
 
-                If HoursInConst > result Then
-                    result = HoursInConst
+                If fProbability > result Then
+                    result = fProbability
                 End If
 
                 If TimeSpan.TotalHours > 24 Then
@@ -367,14 +362,14 @@ Public Class Temporal
 
             Catch ex As Exception
                 ' A row whose dates cannot be read is flagged -1.
-                HoursInConst = -1
+                fProbability = -1
             End Try
             SIS.SetInt(0, 0, "bTimeSpan24&", isTimeSpan24)
             ' Results above 1 are stored as -1, joining the Negative band.
-            If HoursInConst > 1 Then
+            If fProbability > 1 Then
                 SIS.SetFlt(0, 0, "Probability#", -1)
             Else
-                SIS.SetFlt(0, 0, "Probability#", HoursInConst)
+                SIS.SetFlt(0, 0, "Probability#", fProbability)
             End If
             SIS.UpdateItem()
         Next iRow
@@ -396,11 +391,11 @@ Public Class Temporal
                 SIS.Delete("No24Set")
             End If
         End If
-        sFormatedDateTime = "Aoristic analysis for incidents" & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "between " & cboStartHour1.Text & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "and " & cboEndHour1.Text & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "on any day of the week"
-        SIS.SetStr(5, nOverlay, "_notes$", sFormatedDateTime)
+        sNotes = "Aoristic analysis for incidents" & vbNewLine
+        sNotes = sNotes & "between " & cboStartHour1.Text & vbNewLine
+        sNotes = sNotes & "and " & cboEndHour1.Text & vbNewLine
+        sNotes = sNotes & "on any day of the week"
+        SIS.SetStr(5, nOverlay, "_notes$", sNotes)
 
         CreateRangeTheme(nOverlay, 1, 6, "Timespan")
     End Sub
@@ -427,8 +422,8 @@ Public Class Temporal
         Dim fLatestDateTime As Double = fLatestDate + fLatestHour
         Dim deEarliestDateTime As DateTime = Date.FromOADate(fEarliestDateTime)
         Dim deLatestDateTime As DateTime = Date.FromOADate(fLatestDateTime)
-        Dim HoursInConst As Double
-        Dim sFormatedDateTime As String
+        Dim fProbability As Double
+        Dim sNotes As String
 
         Dim recordsInList As Integer = SIS.GetListSize("Incidents")
 
@@ -436,7 +431,7 @@ Public Class Temporal
         SIS.SetInt(7, 0, "_bSuppressUndo&", 0)
         Dim iRow As Integer
         For iRow = 0 To recordsInList - 1
-            HoursInConst = 0
+            fProbability = 0
             Dim isTimeSpan24 As Boolean = False
             Try
                 SIS.OpenList("Incidents", iRow)
@@ -465,30 +460,30 @@ Public Class Temporal
                 Dim colTimeSpan As TimeSpan = deLatest.Subtract(deEarliest)
 
                 If fEarliest >= fEarliestDateTime And fLatest <= fLatestDateTime Then
-                    HoursInConst = 1
+                    fProbability = 1
                 ElseIf fEarliest >= fEarliestDateTime Then
                     Dim TimeDiff As TimeSpan = deLatestDateTime.Subtract(deEarliest)
                     ' A zero-length incident only reaches this branch when it lies after the range
                     ' end, so the tiny divisor gives a large negative value that is clamped to 0.
                     If colTimeSpan.TotalHours = 0 Then
-                        HoursInConst = TimeDiff.TotalHours / 0.000001
+                        fProbability = TimeDiff.TotalHours / 0.000001
                     Else
-                        HoursInConst = TimeDiff.TotalHours / colTimeSpan.TotalHours
+                        fProbability = TimeDiff.TotalHours / colTimeSpan.TotalHours
                     End If
-                    If HoursInConst < 0 Then HoursInConst = 0
+                    If fProbability < 0 Then fProbability = 0
                 ElseIf fLatest <= fLatestDateTime Then
                     Dim TimeDiff As TimeSpan = deLatest.Subtract(deEarliestDateTime)
                     ' As above, a zero-length incident here lies before the range start and ends
                     ' up as 0.
                     If colTimeSpan.TotalHours = 0 Then
-                        HoursInConst = TimeDiff.TotalHours / 0.000001
+                        fProbability = TimeDiff.TotalHours / 0.000001
                     Else
-                        HoursInConst = TimeDiff.TotalHours / colTimeSpan.TotalHours
+                        fProbability = TimeDiff.TotalHours / colTimeSpan.TotalHours
                     End If
-                    If HoursInConst < 0 Then HoursInConst = 0
+                    If fProbability < 0 Then fProbability = 0
                 Else
                     ' The whole range lies inside the incident's span.
-                    HoursInConst = deLatestDateTime.Subtract(deEarliestDateTime).TotalHours / colTimeSpan.TotalHours
+                    fProbability = deLatestDateTime.Subtract(deEarliestDateTime).TotalHours / colTimeSpan.TotalHours
                 End If
 
                 If colTimeSpan.TotalHours > 24 Then
@@ -499,13 +494,13 @@ Public Class Temporal
 
             Catch ex As Exception
                 ' Unreadable dates are flagged -1.
-                HoursInConst = -1
+                fProbability = -1
             End Try
             SIS.SetInt(0, 0, "bTimeSpan24&", isTimeSpan24)
-            If HoursInConst > 1 Then
+            If fProbability > 1 Then
                 SIS.SetFlt(0, 0, "Probability#", -1)
             Else
-                SIS.SetFlt(0, 0, "Probability#", HoursInConst)
+                SIS.SetFlt(0, 0, "Probability#", fProbability)
             End If
             SIS.UpdateItem()
         Next iRow
@@ -529,11 +524,11 @@ Public Class Temporal
         End If
 
 
-        sFormatedDateTime = "Aoristic analysis for incidents" & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "between " & deEarliestDateTime & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "and " & deLatestDateTime & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "in 1 hour blocks"
-        SIS.SetStr(5, Overlay, "_notes$", sFormatedDateTime)
+        sNotes = "Aoristic analysis for incidents" & vbNewLine
+        sNotes = sNotes & "between " & deEarliestDateTime & vbNewLine
+        sNotes = sNotes & "and " & deLatestDateTime & vbNewLine
+        sNotes = sNotes & "in 1 hour blocks"
+        SIS.SetStr(5, Overlay, "_notes$", sNotes)
         CreateRangeTheme(Overlay, 1, 6, "Aoristic")
 
     End Sub
@@ -581,12 +576,12 @@ Public Class Temporal
         SIS.CreatePropertyFilter("NoTi", "Not(Exists('Probability#'))")
         SIS.ScanOverlay("TiNotSet", Overlay, "NoTi", "")
         SIS.EmptyList("TiNotSet")
-        Dim sFormatedDateTime As String
-        sFormatedDateTime = "Aoristic analysis for incidents" & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "between " & sEarliestDateTime & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "and " & sLatestDateTime & vbNewLine
-        sFormatedDateTime = sFormatedDateTime & "in 1 hour blocks"
-        SIS.SetStr(5, Overlay, "_notes$", sFormatedDateTime)
+        Dim sNotes As String
+        sNotes = "Aoristic analysis for incidents" & vbNewLine
+        sNotes = sNotes & "between " & sEarliestDateTime & vbNewLine
+        sNotes = sNotes & "and " & sLatestDateTime & vbNewLine
+        sNotes = sNotes & "in 1 hour blocks"
+        SIS.SetStr(5, Overlay, "_notes$", sNotes)
         CreateRangeTheme(Overlay, highestProbability, 6, "Aoristic")
 
     End Sub
