@@ -452,18 +452,18 @@ Partial Public Class CrimeWizard
                 dWeekHours(i) += tChartWeek.Days(i).Hours(x)
             Next
         Next
-        CreateChart(tChartWeek, dWeekHours, 1, Title, "Simple", False)
+        CreateChart(tChartWeek, dWeekHours, Globals.Period.P_WEEK, Title, "Simple", False)
     End Sub
 
     Private Sub CreateChart(ByVal ChartWeek As Globals.Week, ByVal Summary() As Double, ByVal Period As Integer, ByVal Title As String, ByVal ChartType As String, ByVal bSWDPreView As Boolean)
         Dim sPeriodic As String = Loader.GetBdsSourceFolder
         Dim bdsFile As String = ""
-        ' Period 1 charts hours of the week; Period 2 charts months.
+        ' P_WEEK charts hours of the week; P_YEAR charts months.
         Select Case Period
-            Case 1
+            Case Globals.Period.P_WEEK
                 bdsFile = "Times.bds"
                 Dim iMonths(6, 24) As Integer
-            Case 2
+            Case Globals.Period.P_YEAR
                 bdsFile = "Months.bds"
                 Dim iMonths(6, 12) As Integer
 
@@ -530,7 +530,7 @@ Partial Public Class CrimeWizard
                 ' day as Days(i). WeekdayName follows the current culture, so the Day$ values in
                 ' the dataset must match these uppercase names.
                 Dim sDay As String = WeekdayName(i + 1, False, FirstDayOfWeek.Sunday).ToUpper
-                If Period = 1 Then
+                If Period = Globals.Period.P_WEEK Then
                     For h = 0 To 23
                         ' Create the Hourly Incidents Counts
                         Select1 = "TimeSlot&=" & h + 1 & " and Day$='" & sDay & "'"
@@ -539,7 +539,7 @@ Partial Public Class CrimeWizard
                         Loader.SIS.SetFlt(0, 0, "Incidents#", ChartWeek.Days(i).Hours(h))
                         Loader.SIS.UpdateItem()
                     Next
-                ElseIf Period = 2 Then
+                ElseIf Period = Globals.Period.P_YEAR Then
                     For h = 0 To 11
                         Select1 = "TimeSlot&=" & h + 1 & " and Day$='" & sDay & "'"
 
@@ -556,7 +556,7 @@ Partial Public Class CrimeWizard
             Next
 
 
-            If Period = 1 Then
+            If Period = Globals.Period.P_WEEK Then
                 ' Create the hour slot overlay
                 Call CreateHourSlotsTheme(ChartWeek, bSWDPreView)
                 Loader.SIS.InsertOverlayTheme(2, "Time Slots", 0)
@@ -571,7 +571,7 @@ Partial Public Class CrimeWizard
                 Loader.SIS.InsertOverlayTheme(1, "Daily", 0)
                 Call CreateDayLabelTheme(idx, bSWDPreView)
                 Loader.SIS.InsertOverlayTheme(1, "Incidents per Day", 0)
-            ElseIf Period = 2 Then
+            ElseIf Period = Globals.Period.P_YEAR Then
 
                 ' Create the month slot overlay
                 Call CreateMonthSlotsTheme(ChartWeek)
