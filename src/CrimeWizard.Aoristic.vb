@@ -221,12 +221,10 @@ Partial Public Class CrimeWizard
             Case "Aoristic"
                 Display_Aoristic()
             Case "Chart"
-                Dim sVar As String
-                sVar = ""
                 ' The preview page has already made a single date chart, and the modeller now
                 ' works on that chart's document, so only the aoristic chart is made here.
                 If Me.optAoristic.Checked Then
-                    CreateAoristicPeriodic(sVar, "", False)
+                    CreateAoristicPeriodic("", "", False)
                 End If
                 Me.Close()
             Case "Hotspot"

@@ -12,8 +12,6 @@ Partial Public Class CrimeWizard
         Dim sEndTimeField As String
         Dim dStart As Double
         Dim dEnd As Double
-        Dim dT1 As Double
-        Dim dT2 As Double
         Dim dOverlapTimeStart As Double
         Dim dOverlapTimeEnd As Double
         Dim dOverlapStartTime As Date
@@ -66,25 +64,23 @@ Partial Public Class CrimeWizard
                         dEnd = .GetInt(0, 0, sEndTimeField)
                     End If
 
-                    dT1 = dStart
-                    dT2 = dEnd
-                    Dim dDateStart As DateTime = DateTime.FromOADate(dT1)
-                    Dim dDateEnd As DateTime = DateTime.FromOADate(dT2)
+                    Dim dDateStart As DateTime = DateTime.FromOADate(dStart)
+                    Dim dDateEnd As DateTime = DateTime.FromOADate(dEnd)
 
                     dTimeSpan = dDateEnd.Subtract(dDateStart)
 
                     ' remove double counting
-                    If dT1 >= dOverlapTimeStart And dT2 <= dOverlapTimeEnd Then
+                    If dStart >= dOverlapTimeStart And dEnd <= dOverlapTimeEnd Then
                         dOverlap = 1
                         ' incident all falls within the time we're interested in
-                    ElseIf dT1 >= dOverlapTimeStart Then
+                    ElseIf dStart >= dOverlapTimeStart Then
                         ' Incident starts inside the window but ends after it: the share of its
                         ' hours before the window end. Example: an incident from 20:00 to 04:00 (8
                         ' hours) and a window ending at 00:00 give 4 / 8 = 0.5. An incident
                         ' starting after the window end gives a negative ratio, clamped to 0.
                         dOverlap = dOverlapEndTime.Subtract(dDateStart).TotalHours / dTimeSpan.TotalHours
                         If dOverlap < 0 Then dOverlap = 0
-                    ElseIf dT2 <= dOverlapTimeEnd Then
+                    ElseIf dEnd <= dOverlapTimeEnd Then
                         ' Mirror case: the incident ends inside the window but started before it,
                         ' so take the share of its hours after the window start. An incident
                         ' ending before the window start clamps to 0.
@@ -384,7 +380,6 @@ Partial Public Class CrimeWizard
     End Sub
 
     Private Sub cboEarliest_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboEarliest.SelectedIndexChanged
-        Dim EndTimeField As String
         Dim nOverlay As Integer
         Dim sResults() As String
 
@@ -396,8 +391,7 @@ Partial Public Class CrimeWizard
             With Loader.SIS
 
                 Try
-                    EndTimeField = cboEarliest.Text
-                    .OpenOverlayCursor("CursorEarliest", nOverlay, EndTimeField, 0)
+                    .OpenOverlayCursor("CursorEarliest", nOverlay, cboEarliest.Text, 0)
                     ' Each line of the statistics holds a label and a value separated by a tab.
                     ' The value on the third line (index 2) is used as the earliest date.
                     sResults = .GetCursorFieldStatistics("CursorEarliest", 0).Split(ControlChars.CrLf)
@@ -413,7 +407,6 @@ Partial Public Class CrimeWizard
     End Sub
 
     Private Sub cboLatest_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboLatest.SelectedIndexChanged
-        Dim EndTimeField As String
         Dim nOverlay As Integer
         Dim sResults() As String
 
@@ -425,14 +418,13 @@ Partial Public Class CrimeWizard
             With Loader.SIS
 
                 Try
-                    EndTimeField = cboLatest.Text
-                    .OpenOverlayCursor("CursorLatest", nOverlay, EndTimeField, 0)
+                    .OpenOverlayCursor("CursorLatest", nOverlay, cboLatest.Text, 0)
                     sResults = .GetCursorFieldStatistics("CursorLatest", 0).Split(ControlChars.CrLf)
                     ' The fourth line (index 3) supplies the latest date. Assigning to a Long
                     ' rounds it to a whole day in the same way.
                     Dim iLatestTime As Long = Val(sResults(3).Split(ControlChars.Tab)(1))
                     .CloseCursor("CursorLatest")
-                    dtpLatestDate.Value = Date.FromOADate(CDbl(iLatestTime))
+                    dtpLatestDate.Value = Date.FromOADate(iLatestTime)
                 Catch
                     dtpLatestDate.Value = Date.Today
                 End Try
@@ -499,7 +491,7 @@ Partial Public Class CrimeWizard
         trbTime.LargeChange = iIncrement * 10
         trbTime.Value = Int(dStartMins)
         trbTime.TickFrequency = iIncrement
-        lblIndex.Text = CStr(0)
+        lblIndex.Text = 0
 
         ' CStr of a Date at midnight prints only the date, so the time is appended to keep the
         ' label uniform.
@@ -641,13 +633,13 @@ Partial Public Class CrimeWizard
             btnPlay.Text = "Stop"
 
             trbTime.Value = trbTime.Minimum
-            lblIndex.Text = CStr(0)
+            lblIndex.Text = 0
         Else
             Timer1.Enabled = False
             btnPlay.Text = "Play"
 
             trbTime.Value = trbTime.Minimum
-            lblIndex.Text = CStr(0)
+            lblIndex.Text = 0
         End If
 
 
@@ -665,7 +657,7 @@ Partial Public Class CrimeWizard
             trbTime.Value = trbTime.Minimum
             Timer1.Enabled = False
             btnPlay.Text = "Play"
-            lblIndex.Text = CStr(0)
+            lblIndex.Text = 0
 
             iOverlay = lbTimeOverlays.SelectedIndex
             Loader.SIS.SetOverlayFilter(iOverlay, "")
@@ -716,7 +708,7 @@ Partial Public Class CrimeWizard
             End If
 
             ' Number of slices from the start of the timeline.
-            lblIndex.Text = CStr(CDbl(trbTime.Value - trbTime.Minimum) / CDbl(trbTime.TickFrequency))
+            lblIndex.Text = (trbTime.Value - trbTime.Minimum) / trbTime.TickFrequency
 
         End With
 

@@ -1,7 +1,6 @@
 Option Explicit On
 Imports Cadcorp.SIS.GisLink.Library
 Imports Divelements.WizardFramework
-Imports Globals
 
 Partial Public Class CrimeWizard
     Inherits System.Windows.Forms.Form
@@ -146,8 +145,6 @@ Partial Public Class CrimeWizard
     End Sub
 
     Private Sub CreateAoristicPeriodic(ByVal Formula As String, ByVal Title As String, ByVal bCreateSWD As Boolean)
-        Dim tmp As Integer
-        tmp = lsPeriodicOverlays.SelectedIndex
         ' Load Weekly Incident count into memory
         Dim ChartWeek As Week
         Dim iDay As Integer
@@ -157,10 +154,10 @@ Partial Public Class CrimeWizard
         Next iDay
 
         If rtbFormula.Text = "" Then
-            SIS.ScanOverlay("Incidents", tmp, "", "")
+            SIS.ScanOverlay("Incidents", lsPeriodicOverlays.SelectedIndex, "", "")
         Else
             SIS.CreatePropertyFilter("MyFilter", rtbFormula.Text)
-            SIS.ScanOverlay("Incidents", tmp, "MyFilter", "")
+            SIS.ScanOverlay("Incidents", lsPeriodicOverlays.SelectedIndex, "MyFilter", "")
         End If
 
         Dim ListSize As Integer = SIS.GetListSize("Incidents")
@@ -185,7 +182,7 @@ Partial Public Class CrimeWizard
 
             Try
                 Dim saAttributes() As String
-                saAttributes = SIS.GetCursorFieldValues("Incidents", vbTab, CStr(0)).Split(vbTab)
+                saAttributes = SIS.GetCursorFieldValues("Incidents", vbTab, 0).Split(vbTab)
 
                 Dim dtmin As Double
                 Dim dtMax As Double

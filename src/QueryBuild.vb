@@ -41,8 +41,7 @@ Public Class QueryBuild
     Private Sub QueryBuild_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Cursor = Cursors.WaitCursor
-        Dim iOv As Integer = iSelectIndex
-        Loader.SIS.GetOverlaySchema(iOv, "Schema")
+        Loader.SIS.GetOverlaySchema(iSelectIndex, "Schema")
         Loader.SIS.LoadSchema("Schema")
         lstColumns.Items.Clear()
         Dim iColumns As Integer = Loader.SIS.GetInt(11, 0, "_nColumns&")
@@ -53,7 +52,7 @@ Public Class QueryBuild
             mColumn = Loader.SIS.GetStr(12, i, "_formula$")
             lis.SubItems.Add(Loader.SIS.GetStr(12, i, "_formula$"))
             Dim sDataType As String = ""
-            Dim oDataSet As Integer = Loader.SIS.GetInt(5, iOv, "_nDataset&")
+            Dim oDataSet As Integer = Loader.SIS.GetInt(5, iSelectIndex, "_nDataset&")
             Loader.SIS.OpenFormulaItem(oDataSet, "_class$<>'rubbish'")
             sDataType = common.GetColumnDataType(mColumn)
             ' The data type is kept on the item and copied to txtCol1 and txtCol2 Tag. The date
@@ -380,7 +379,7 @@ Public Class QueryBuild
                     txtVal2.Text = sVal
                     ' The listed value is taken as an OA serial for display; Val reads an empty
                     ' value as 0.
-                    txtVal22.Text = CDate(DateTime.FromOADate(Val(sVal)))
+                    txtVal22.Text = DateTime.FromOADate(Val(sVal))
                 Else
                     txtVal2.Text = sVal
                     txtVal22.Text = sVal
@@ -399,7 +398,7 @@ Public Class QueryBuild
         Else
             If sCol1.Contains("Date") Then
                 txtVal1.Text = sVal
-                txtVal11.Text = CDate(DateTime.FromOADate(Val(sVal)))
+                txtVal11.Text = DateTime.FromOADate(Val(sVal))
             Else
                 txtVal1.Text = sVal
                 txtVal11.Text = sVal
@@ -413,11 +412,11 @@ Public Class QueryBuild
         ' Int drops the time part, e.g. 43831.75 becomes 43831.
         Dim number As Double = Int(dtpInsertDate.Value.ToOADate)
         Dim numStr As String = number.ToString
-        Dim sol1 = lstColumns.SelectedItems.Item(0).SubItems.Item(1).Text
+        Dim sCol1 = lstColumns.SelectedItems.Item(0).SubItems.Item(1).Text
         Dim q = ""
         ' Text date columns are compared with Round(n,0) to match the Round(...) wrapping applied
         ' to the column.
-        If sol1.EndsWith("$") And sol1.Contains("Date") Then
+        If sCol1.EndsWith("$") And sCol1.Contains("Date") Then
             If txtVal22.BackColor = Color.AliceBlue Then
                 txtVal2.Text = "Round(" & numStr & ",0)"
                 txtVal22.Text = dtpInsertDate.Value
@@ -469,17 +468,14 @@ Public Class QueryBuild
     End Sub
 
     Private Sub Strikeout(ByVal oControl As Control)
-        ' FontStyle value 8 is Strikeout and 0 is Regular.
-        Dim fs As Integer = 8
-        Dim fontTemp As New Font(oControl.Font.Name, 8.25, fs, GraphicsUnit.Point)
+        Dim fontTemp As New Font(oControl.Font.Name, 8.25, FontStyle.Strikeout, GraphicsUnit.Point)
         oControl.Font = fontTemp
         ' Moves the highlight back to row 1, so later additions go to the first condition.
         SetBackColours(txtCol1, txtVal1)
     End Sub
 
     Private Sub UnStrike(ByVal oControl As Control)
-        Dim fs As Integer = 0
-        Dim fontTemp As New Font(oControl.Font.Name, 8.25, fs, GraphicsUnit.Point)
+        Dim fontTemp As New Font(oControl.Font.Name, 8.25, FontStyle.Regular, GraphicsUnit.Point)
         oControl.Font = fontTemp
     End Sub
 
@@ -535,18 +531,18 @@ Public Class QueryBuild
 
     Private Sub rtbFormula_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rtbFormula.TextChanged
 
-        Dim bDisable As Boolean = False
+        Dim bEnable As Boolean = False
 
         ' Apply is enabled only for a non-empty formula containing =, < or >.
         If rtbFormula.TextLength > 0 And Regex.IsMatch(rtbFormula.Text, "[=<>]") Then
-            bDisable = True
+            bEnable = True
         Else
 
-            bDisable = False
+            bEnable = False
 
         End If
 
-        Me.btnApply.Enabled = bDisable
+        Me.btnApply.Enabled = bEnable
 
     End Sub
 End Class

@@ -43,7 +43,6 @@ Public Class fclsPeriodic
         Dim nOverlay As Integer
         Dim nDataset As Integer
         Dim column As ListViewItem
-        Dim columnName As String
         Dim columnType As String
         Dim columnCount As Integer
 
@@ -1057,12 +1056,11 @@ Public Class fclsPeriodic
         Dim PeriodArray(0, 0) As Integer
         Dim dt As DateTime
         Dim StartDir As String
-        Dim bdsName As String, bdsFormat As String
+        Dim bdsFormat As String
         Dim nWeekDay As Integer
         Dim TimeSlot As Integer
         Dim MonthSlot As Integer
         Dim Whr As String = ""
-        Dim Whr1 As String = ""
         Dim Dayt As String = ""
 
         Select Case Period
