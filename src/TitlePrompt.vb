@@ -202,8 +202,7 @@ Public Class TitlePrompt
                     '** find day and hour from text field
                     Dim dTemp As Date
                     dTemp = Date.Parse(SIS.GetStr(0, 0, DateAttribute))
-                    Dim ddd As Double = dTemp.ToOADate
-                    aDate = Date.FromOADate(ddd)
+                    aDate = Date.FromOADate(dTemp.ToOADate)
 
                 Else
                     '** float value - treat as date/time value
@@ -238,7 +237,7 @@ Public Class TitlePrompt
         Next
 
 
-        CreateChart(ChartWeek, DaySummary, 1, txtTitle.Text, "Simple")
+        CreateChart(ChartWeek, DaySummary, Globals.Period.P_WEEK, txtTitle.Text, "Simple")
 
         CreatePeriodicWeek = iInstanceCount
     End Function
@@ -283,8 +282,7 @@ Public Class TitlePrompt
                     '** find day and hour from text field
                     Dim dTemp As Date
                     dTemp = Date.Parse(SIS.GetStr(0, 0, DateAttribute))
-                    Dim ddd As Double = dTemp.ToOADate
-                    aDate = Date.FromOADate(ddd)
+                    aDate = Date.FromOADate(dTemp.ToOADate)
 
                 Else
                     '** float value - treat as date/time value
@@ -315,7 +313,7 @@ Public Class TitlePrompt
             Next
         Next
 
-        CreateChart(ChartWeek, MonthSummary, 2, txtTitle.Text, "Simple")
+        CreateChart(ChartWeek, MonthSummary, Globals.Period.P_YEAR, txtTitle.Text, "Simple")
         CreatePeriodicYear = iInstanceCount
     End Function
 
@@ -357,8 +355,8 @@ Public Class TitlePrompt
         For i As Integer = 0 To nCount - 1
             'Get Earliest & Latest values as Date / Time values
             Try
-                Dim sFieldnames As String = SIS.GetCursorFieldValues(sLayer, vbTab, 0)
-                Dim sFieldValues() As String = sFieldnames.Split(vbTab.ToCharArray)
+                Dim sRowValues As String = SIS.GetCursorFieldValues(sLayer, vbTab, 0)
+                Dim sFieldValues() As String = sRowValues.Split(vbTab.ToCharArray)
 
                 Dim dtEarliest As Date = Nothing
                 Dim dtLatest As Date = Nothing
@@ -478,7 +476,7 @@ Public Class TitlePrompt
         Next
 
 
-        CreateChart(ChartWeek, Summary, 1, txtTitle.Text, "Aoristic")
+        CreateChart(ChartWeek, Summary, Globals.Period.P_WEEK, txtTitle.Text, "Aoristic")
         CreateAoristicPeriodic = rMissingVals
 
     End Function
@@ -497,14 +495,14 @@ Public Class TitlePrompt
         Dim HoursBDS As String = ""
         Dim Timespan(,) As Integer
 
-        ' Period 1 builds the 24-hour chart and Period 2 the 12-month chart.
+        ' P_WEEK builds the 24-hour chart and P_YEAR the 12-month chart.
         Select Case Period
-            Case 1
+            Case Globals.Period.P_WEEK
                 HoursBDS = "\Hours.bds"
                 TimesBDS = "Times.bds"
                 ReDim Timespan(6, 24)
 
-            Case 2
+            Case Globals.Period.P_YEAR
                 HoursBDS = "\MonthlyTotals.bds"
                 TimesBDS = "Months.bds"
                 ReDim Timespan(6, 12)
@@ -579,7 +577,7 @@ Public Class TitlePrompt
             ' the current culture is compared against Day$.
             Dim Day As String = WeekdayName(i + 1, , vbSunday).ToUpper
             'Day Labels
-            If Period = 1 Then
+            If Period = Globals.Period.P_WEEK Then
                 For ii As Integer = 0 To 23
                     ' TimeSlot& 1 to 24 hold hours 0 to 23. TimeSlot& 0 is the day-label item
                     ' written below.
@@ -589,7 +587,7 @@ Public Class TitlePrompt
                     SIS.UpdateItem()
 
                 Next
-            ElseIf Period = 2 Then
+            ElseIf Period = Globals.Period.P_YEAR Then
                 ' Month Slots
                 For ii As Integer = 0 To 11
                     SQL = "TimeSlot&=" & CStr(ii + 1) & " and Day$='" & Day & "'"
@@ -615,9 +613,9 @@ Public Class TitlePrompt
 
         ' Aoristic weights are fractional, so their labels show two decimals and simple counts
         ' show none. The same value turns on the 45 degree rotation in CreateHourSlotsLabelTheme.
-        Dim bShowZero As Integer = IIf(ChartType = "Aoristic", 2, 0)
+        Dim iRounding As Integer = IIf(ChartType = "Aoristic", 2, 0)
 
-        If Period = 1 Then
+        If Period = Globals.Period.P_WEEK Then
             'hour slot totals
             For i As Integer = 0 To 23
 
@@ -647,19 +645,19 @@ Public Class TitlePrompt
             ' refers to that name, so every pair must stay in this order.
             SIS.InsertOverlayTheme(2, "Time Slots", 0)
             'created the label theme for each hour total - Day
-            CreateHourSlotsLabelTheme(bShowZero)
+            CreateHourSlotsLabelTheme(iRounding)
             SIS.InsertOverlayTheme(2, "Incidents per Hour", 0)
             '
             CreateDaysTheme(Summary)
             SIS.InsertOverlayTheme(1, "Daily", 0)
-            CreateDayLabelTheme(bShowZero)
+            CreateDayLabelTheme(iRounding)
             SIS.InsertOverlayTheme(1, "Incidents per Day", 0)
             ' Both Hours-overlay label themes are stored by CreateDayLabelTheme above, so they can
             ' only be inserted after it.
             SIS.InsertOverlayTheme(3, "Incidents Average per Time Slot", 0)
             SIS.InsertOverlayTheme(3, "Incidents Total per Time Slot", 0)
 
-        ElseIf Period = 2 Then
+        ElseIf Period = Globals.Period.P_YEAR Then
 
             'month slot totals
             For i As Integer = 0 To 11
@@ -691,7 +689,7 @@ Public Class TitlePrompt
             '
             CreateDaysTheme(Summary)
             SIS.InsertOverlayTheme(1, "Daily", 0)
-            CreateDayLabelTheme(bShowZero)
+            CreateDayLabelTheme(iRounding)
             SIS.InsertOverlayTheme(1, "Incidents per Day", 0)
             SIS.InsertOverlayTheme(3, "Incidents Average per Time Slot", 0)
             SIS.InsertOverlayTheme(3, "Incidents Total per Time Slot", 0)
