@@ -174,7 +174,7 @@ Partial Public Class CrimeWizard
         Me.Close()
     End Sub
 
-    Private Sub FinishPage1_BeforeDisplay(ByVal sender As Object, ByVal e As EventArgs) Handles WizardFinishPage.BeforeDisplay
+    Private Sub WizardFinishPage_BeforeDisplay(ByVal sender As Object, ByVal e As EventArgs) Handles WizardFinishPage.BeforeDisplay
 
         Dim msg As String = ""
         If Wizard1.Tag = "Aoristic" Then
@@ -278,7 +278,7 @@ Partial Public Class CrimeWizard
 
         ' If none of the three options is checked, nothing is computed.
         If Me.chk1.Checked Then
-            DoBetween2()
+            DoBetweenHours()
         ElseIf Me.chk3.Checked Then
             DoDaily()
         ElseIf Me.chk4.Checked Then
@@ -409,7 +409,7 @@ Partial Public Class CrimeWizard
     End Sub
 
 
-    Private Sub DoBetween2()
+    Private Sub DoBetweenHours()
 
         Dim j As Integer
 

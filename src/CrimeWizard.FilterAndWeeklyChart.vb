@@ -7,7 +7,7 @@ Partial Public Class CrimeWizard
         Wizard1.CancelText = "Cancel"
     End Sub
 
-    Private Sub WizardpageChart_AfterDisplay(ByVal sender As Object, ByVal e As System.EventArgs) Handles WizardPageChart.AfterDisplay
+    Private Sub WizardPageChart_AfterDisplay(ByVal sender As Object, ByVal e As System.EventArgs) Handles WizardPageChart.AfterDisplay
         Dim iColumns As Integer
         Dim i As Integer
         Dim sFieldname As String

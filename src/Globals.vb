@@ -98,7 +98,7 @@ Public Module Globals
     ''' <summary>
     ''' PageNum selects the wizard's start page. The handlers pass 0-4.
     ''' </summary>
-    Public Sub Int_CrimeWizard(ByRef PageNum As Integer)
+    Public Sub ShowCrimeWizard(ByRef PageNum As Integer)
         Dim Wizard As New CrimeWizard(PageNum)
         Dim i As Integer
         Dim NumOverlays As Integer

@@ -260,11 +260,11 @@ Public Class Loader
     End Sub
 
 
-    Private Sub EditQueryWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
+    Private Sub ChooseAnalysisWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         ' Binds the shared SIS to the clicked modeller before the wizard runs. The order
         ' matters, because the wizard reads Loader.SIS.
         SIS = e.MapModeller
-        Int_CrimeWizard(0)
+        ShowCrimeWizard(0)
         ' ShowDialog is modal, so disposal waits until the wizard closes. Clearing SIS
         ' afterwards makes the next read take over a fresh modeller, not reuse a disposed one.
         SIS.Dispose()
@@ -273,26 +273,26 @@ Public Class Loader
 
     Private Sub PeriodicWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         SIS = e.MapModeller
-        Int_CrimeWizard(3)
+        ShowCrimeWizard(3)
         SIS.Dispose()
         SIS = Nothing
     End Sub
     Private Sub HotspotsWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         SIS = e.MapModeller
-        Int_CrimeWizard(4)
+        ShowCrimeWizard(4)
         SIS.Dispose()
         SIS = Nothing
     End Sub
 
     Private Sub TemporalTimelineWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         SIS = e.MapModeller
-        Int_CrimeWizard(2)
+        ShowCrimeWizard(2)
         SIS.Dispose()
         SIS = Nothing
     End Sub
     Private Sub TemporalAoristicWizardHandler(ByVal sender As Object, ByVal e As Cadcorp.SIS.GisLink.Library.SisClickArgs)
         SIS = e.MapModeller
-        Int_CrimeWizard(1)
+        ShowCrimeWizard(1)
         SIS.Dispose()
         SIS = Nothing
     End Sub
@@ -387,7 +387,7 @@ Public Class Loader
                 Wizard.LargeImage = True
                 Wizard.Help = "Step-by-step crime analysis."
                 Wizard.Description = "A wizard that leads through aoristic, timeline, periodic chart and hotspot analysis."
-                Wizard.SubItems.Add(New SisRibbonButton("Choose Analysis...", New SisClickHandler(AddressOf EditQueryWizardHandler)))
+                Wizard.SubItems.Add(New SisRibbonButton("Choose Analysis...", New SisClickHandler(AddressOf ChooseAnalysisWizardHandler)))
                 Wizard.SubItems.Add(New SisRibbonButton("Aoristic...", New SisClickHandler(AddressOf TemporalAoristicWizardHandler)))
                 Wizard.SubItems.Add(New SisRibbonButton("Timeline...", New SisClickHandler(AddressOf TemporalTimelineWizardHandler)))
                 Wizard.SubItems.Add(New SisRibbonButton("Periodic Chart...", New SisClickHandler(AddressOf PeriodicWizardHandler)))

@@ -76,9 +76,9 @@ Public Class Temporal
                                   "continue?", vbQuestion + vbYesNo, "Aoristic Analysis")
             If result = vbYes Then
                 If chk1.Checked Then
-                    ' lbCloseForm is passed by reference because DoBetween2 clears it when the
+                    ' lbCloseForm is passed by reference because DoBetweenHours clears it when the
                     ' hour pair is rejected.
-                    DoBetween2(lbCloseForm)
+                    DoBetweenHours(lbCloseForm)
                 ElseIf chk3.Checked Then
                     DoDaily()
                 ElseIf chk4.Checked Then
@@ -92,7 +92,7 @@ Public Class Temporal
                 lbCloseForm = False
             End If
         ElseIf chk1.Checked Then
-            DoBetween2(lbCloseForm)
+            DoBetweenHours(lbCloseForm)
         ElseIf chk3.Checked Then
             DoDaily()
         ElseIf chk4.Checked Then
@@ -231,7 +231,7 @@ Public Class Temporal
     ''' Hour window analysis ignoring the date: fraction of each incident's span falling inside the
     ''' daily window from cboStartHour1 to cboEndHour1.
     ''' </summary>
-    Private Sub DoBetween2(ByRef lbCloseForm As Boolean)
+    Private Sub DoBetweenHours(ByRef lbCloseForm As Boolean)
         Dim nOverlay As Integer = CopyPoints("Within Timespan " & cboStartHour1.Text & " & " & cboEndHour1.Text)
         Dim sEarliest As String = cboEarliest.Text
         Dim sLatest As String = cboLatest.Text
@@ -705,7 +705,7 @@ Public Class Temporal
 
     End Sub
     Private Sub Temporal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Both hours start at 01:00, a pair DoBetween2 rejects until the end hour is changed.
+        ' Both hours start at 01:00, a pair DoBetweenHours rejects until the end hour is changed.
         cboStartHour1.SelectedIndex = 0
         cboEndHour1.SelectedIndex = 0
         cboDay3.SelectedIndex = 0
