@@ -85,7 +85,7 @@ Public Class QueryBuild
         Loader.SIS.OpenListCursor("SelectionCursor", "Items", mColumn)
         Dim sValues As String = Loader.SIS.GetCursorValues("SelectionCursor", 0, 0, vbTab, "")
         ' Splits on tab, matching the separator passed to GetCursorValues.
-        Dim sArray As String() = sValues.Split(Chr(9))
+        Dim sArray As String() = sValues.Split(vbTab)
         ' Sorting compares strings, so numbers sort as text: {"9", "10", "9"} becomes {"10", "9"}.
         Dim sUniqueArray As String() = GetUniqueArray(sArray, True)
         ' This is an upper bound, not a count. For 3 unique values it is 2, and the caption below

@@ -62,7 +62,7 @@ Public Class Timeline
             ' At exact midnight the VB date-to-string conversion drops the time, so " 00:00:00" is
             ' appended to keep the label's format the same.
             If trbTime.Value / 1440 = Int(trbTime.Value / 1440) Then
-                lblCurrent.Text = Date.FromOADate(trbTime.Value / 1440) & " 00:" & "00:00"
+                lblCurrent.Text = Date.FromOADate(trbTime.Value / 1440) & " 00:00:00"
             Else
                 lblCurrent.Text = Date.FromOADate(trbTime.Value / 1440)
             End If
@@ -237,7 +237,7 @@ Public Class Timeline
 
         End Try
         If trbTime.Value / 1440 = Int(trbTime.Value / 1440) Then
-            lblCurrent.Text = Date.FromOADate(trbTime.Value / 1440) & " 00:" & "00:00"
+            lblCurrent.Text = Date.FromOADate(trbTime.Value / 1440) & " 00:00:00"
         Else
             lblCurrent.Text = Date.FromOADate(trbTime.Value / 1440)
         End If
@@ -261,23 +261,23 @@ Public Class Timeline
 
             Try
                 If cboDateTime.Text.EndsWith("@") Then
-                    Dim cDescription As String
-                    cDescription = "1.0 * " & cboDateTime.Text
+                    Dim cFormula As String
+                    cFormula = "1.0 * " & cboDateTime.Text
                     SIS.GetOverlaySchema(iOverlay, "Schema")
                     SIS.LoadSchema("Schema")
-                    SIS.InsertSchemaColumn(cDescription, 0)
+                    SIS.InsertSchemaColumn(cFormula, 0)
                     SIS.SetStr(12, 0, "_description$", "NumericalDate")
                     SIS.SetInt(12, 0, "_type&", 5)
-                    SIS.OpenOverlayCursor("CursorDateTime", iOverlay, cDescription, -1)
+                    SIS.OpenOverlayCursor("CursorDateTime", iOverlay, cFormula, -1)
                 Else
                     SIS.OpenOverlayCursor("CursorDateTime", iOverlay, cboDateTime.Text, 0)
                 End If
 
-                astrStatistics = SIS.GetCursorFieldStatistics("CursorDateTime", 0).Split(Chr(13))
+                astrStatistics = SIS.GetCursorFieldStatistics("CursorDateTime", 0).Split(vbCr)
                 ' Whole day numbers: Int keeps the first incident's day, and assigning to Integer
                 ' rounds the last one.
-                iMinimum = Int(Val(astrStatistics(2).Split(Chr(9))(1)))
-                iMaximum = Val(astrStatistics(3).Split(Chr(9))(1))
+                iMinimum = Int(Val(astrStatistics(2).Split(vbTab)(1)))
+                iMaximum = Val(astrStatistics(3).Split(vbTab)(1))
 
                 SIS.CloseCursor("CursorDateTime")
 
