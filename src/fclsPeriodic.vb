@@ -230,8 +230,8 @@ Public Class fclsPeriodic
     Private Sub lstColumns_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstColumns.Click
 
         Dim sValues() As String
-        Dim bIsPicture As Boolean
-        Dim bIsNote As Boolean
+        Dim bIsDate As Boolean
+        Dim bIsText As Boolean
 
         If lstColumns.SelectedItems.Count > 0 Then
 
@@ -247,8 +247,8 @@ Public Class fclsPeriodic
             mColumn = strFormula
 
             ' Extract the unique values from the column
-            bIsPicture = mColumn.EndsWith("@")
-            bIsNote = mColumn.EndsWith("$")
+            bIsDate = mColumn.EndsWith("@")
+            bIsText = mColumn.EndsWith("$")
 
             lvwValues.Items.Clear()
 
@@ -277,10 +277,10 @@ Public Class fclsPeriodic
                     Dim item As New ListViewItem
                     item.Text = value
                     Try
-                        ' Picture and note columns get no As Date text. For all other columns the
+                        ' Date and text columns get no As Date text. For all other columns the
                         ' value is read as an OLE Automation date, and a failure disables date
                         ' insertion.
-                        If Not (bIsPicture Or bIsNote) Then item.SubItems.Add(AsDate(value))
+                        If Not (bIsDate Or bIsText) Then item.SubItems.Add(AsDate(value))
                     Catch ex As Exception
                         dtpInsertDate.Enabled = False
                     End Try
@@ -304,7 +304,7 @@ Public Class fclsPeriodic
                     Dim item2 As New ListViewItem
                     item2.Text = aValues(n)
                     Try
-                        If Not (bIsPicture Or bIsNote) Then item2.SubItems.Add(AsDate(Val(aValues(n))))
+                        If Not (bIsDate Or bIsText) Then item2.SubItems.Add(AsDate(Val(aValues(n))))
                     Catch ex As Exception
                         dtpInsertDate.Enabled = False
                     End Try
