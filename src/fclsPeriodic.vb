@@ -1504,9 +1504,6 @@ Public Class fclsPeriodic
 
             Me.Hide()
 
-            ' Pick out the required number of iterations
-            Dim iterations As Integer = Math.Round(Val(cboIterations.Text))
-
             ' Create a hotspot map
             CreateHotspotMap(PointItems)
             Me.Show()
