@@ -298,7 +298,7 @@ Partial Public Class CrimeWizard
         Dim uchoice As Integer = Me.cboDay3.SelectedIndex
         Dim uearly As String = Me.cboEarliest.Text
         Dim ulate As String = Me.cboLatest.Text
-        Dim IncOverlay As String
+        Dim sNotes As String
 
         ' Redraw stays off while every incident is updated and is switched back on at the end.
         SIS.SetInt(4, 0, "_bRedraw&", False)
@@ -328,16 +328,12 @@ Partial Public Class CrimeWizard
                     dtLate = SIS.GetInt(0, 0, ulate)
                 End If
 
-                Dim dumFirst As Date = Date.FromOADate(dtEarly)
-                Dim dumLast As Date = Date.FromOADate(dtLate)
+                Dim dtFirst As Date = Date.FromOADate(dtEarly)
+                Dim dtLast As Date = Date.FromOADate(dtLate)
 
-                Dim start As Double = dumFirst.Hour
-                Dim startMin As Double = dumFirst.Minute / 60
-                Dim endHr As Double = dumLast.Hour
-                Dim endMin As Double = dumLast.Minute / 60
-                Dim fday As Integer = dumFirst.DayOfWeek
-                Dim lday As Integer = dumLast.DayOfWeek
-                Dim ts As TimeSpan = dumLast.Subtract(dumFirst)
+                Dim fday As Integer = dtFirst.DayOfWeek
+                Dim lday As Integer = dtLast.DayOfWeek
+                Dim ts As TimeSpan = dtLast.Subtract(dtFirst)
 
                 ' A latest time before the earliest one is marked -1 rather than given a share.
                 If ts.Ticks < 0 Then
@@ -400,9 +396,9 @@ Partial Public Class CrimeWizard
             SIS.Delete("No24Set")
         End If
 
-        IncOverlay = "Probabilities" & vbCrLf
-        IncOverlay = IncOverlay & "on " & uday
-        SIS.SetStr(5, newOID, "_notes$", IncOverlay)
+        sNotes = "Probabilities" & vbCrLf
+        sNotes = sNotes & "on " & uday
+        SIS.SetStr(5, newOID, "_notes$", sNotes)
         Call CreateRangeTheme(newOID, 1, 6, "Specified Day")
 
         SIS.SetInt(4, 0, "_bRedraw&", True)
@@ -520,7 +516,6 @@ Partial Public Class CrimeWizard
                 End If
 
                 If probrat > maxprob Then maxprob = probrat
-                TotalHrs = ts.TotalHours
                 tsgt24 = ts.TotalHours > 24
             Catch ex As Exception
                 ' Unreadable or unparsable dates give -1.
