@@ -558,7 +558,7 @@ Partial Public Class CrimeWizard
         iIncrement = Val(cboDays.Text) * 1440 + Val(cboHours.Text) * 60
         UpdateDateTime()
     End Sub
-    Private Sub Timeline_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CrimeWizard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Index 1 fires cboDays_SelectedIndexChanged, which sets iIncrement and builds the
         ' trackbar.
         cboDays.SelectedIndex = 1
