@@ -885,22 +885,22 @@ Public Class TitlePrompt
             Dim iDayOfWeek As Integer
             Dim iHour As Integer
 
-            Dim iConsiderationPeriod As Double = dLatest - dEarliest
+            Dim dConsiderationPeriod As Double = dLatest - dEarliest
             Dim iIntendTimeWithinTimeslot As Integer = 0
             'see if the earliest / latest occurred in same hour slot on different days
             'if so Number of hours in Consideration Time Period is reduced by 1 (to account for 
             'the fact that We will be assigning values to the latest time slot separately)
-            If dtEarliest.Hour = dtLatest.Hour And iConsiderationPeriod >= 1 Then
+            If dtEarliest.Hour = dtLatest.Hour And dConsiderationPeriod >= 1 Then
                 iIntendTimeWithinTimeslot = 1
             Else : iIntendTimeWithinTimeslot = 0
             End If
             'Calculate the Weighted Value for this latest offence
             'Weighted value = 1 / N where N is number of timeslots in the TimePeriod = (latest - earliest) * 24 
-            Dim dWeightedValue As Double = Math.Round(1 / (iConsiderationPeriod * 24 - iIntendTimeWithinTimeslot), 6)
+            Dim dWeightedValue As Double = Math.Round(1 / (dConsiderationPeriod * 24 - iIntendTimeWithinTimeslot), 6)
 
             ' A span under one day touches at most two weekdays, which are told apart by DayOfWeek
             ' alone.
-            If iConsiderationPeriod < 1 Then
+            If dConsiderationPeriod < 1 Then
                 'Incident on same day or immediately following day
                 If dtEarliest.DayOfWeek = dtLatest.DayOfWeek Then
                     'Incident in a single day
