@@ -164,17 +164,17 @@ Partial Public Class CrimeWizard
 
         '  Start and End attributes as selected by the user
 
-        Dim strStartDateField As String, strEndDateField As String, strAmountField As String
-        Dim strStartDateAndEndField As String
+        Dim strStartDateField As String, strEndDateField As String, strFallbackDateField As String
+        Dim strFields As String
 
         strStartDateField = cboEarliestC.Text
         strEndDateField = cboLatestC.Text
-        strAmountField = cboDateTimeC.Text
+        strFallbackDateField = cboDateTimeC.Text
 
-        ' Field order here fixes the split indexes below: 0 is the start, 1 the end, 2 the amount.
-        strStartDateAndEndField = strStartDateField & vbTab & strEndDateField & vbTab & strAmountField
+        ' Field order here fixes the split indexes below: 0 is the start, 1 the end, 2 the fallback.
+        strFields = strStartDateField & vbTab & strEndDateField & vbTab & strFallbackDateField
 
-        SIS.OpenListCursor("Incidents", "Incidents", strStartDateAndEndField)
+        SIS.OpenListCursor("Incidents", "Incidents", strFields)
         SIS.MoveCursorToBegin("Incidents")
 
         Dim i As Integer
@@ -206,7 +206,7 @@ Partial Public Class CrimeWizard
                 dValue = Val(saAttributes(2))
                 ' A text column holds the single date/time as text.
                 Dim dtValue As Date
-                If strAmountField.EndsWith("$") AndAlso DateTime.TryParse(saAttributes(2), dtValue) Then dValue = dtValue.ToOADate
+                If strFallbackDateField.EndsWith("$") AndAlso DateTime.TryParse(saAttributes(2), dtValue) Then dValue = dtValue.ToOADate
 
                 Dim odtMin As Date = Date.FromOADate(dtmin)
                 Dim odtMax As Date = Date.FromOADate(dtMax)
