@@ -308,7 +308,7 @@ Partial Public Class CrimeWizard
             ' Seven slots, indexed by DayOfWeek. The array is re-created for each incident so that
             ' sums don't carry over between items.
             Dim probArray(6) As Double
-            Dim tsgt24 As Boolean = False
+            Dim bTimeSpan24 As Boolean = False
             Try
                 SIS.OpenList("Incidents", c)
                 Dim dtEarly As Double
@@ -354,17 +354,17 @@ Partial Public Class CrimeWizard
                 End If
                 ' Only a span strictly longer than 24 hours counts.
                 If ts.TotalHours > 24 Then
-                    tsgt24 = True
+                    bTimeSpan24 = True
                 Else
-                    tsgt24 = False
+                    bTimeSpan24 = False
                 End If
 
             Catch e As Exception
                 ' Unreadable or unparsable dates give -1.
                 probArray(uchoice) = -1
             End Try
-            ' Also reached when the try block threw. In that case tsgt24 stays False.
-            SIS.SetInt(0, 0, "bTimeSpan24&", tsgt24)
+            ' Also reached when the try block threw. In that case bTimeSpan24 stays False.
+            SIS.SetInt(0, 0, "bTimeSpan24&", bTimeSpan24)
             If probArray(uchoice) > 1 Then
                 SIS.SetFlt(0, 0, "Probability#", -1)
             Else
@@ -432,7 +432,7 @@ Partial Public Class CrimeWizard
         numItems = SIS.GetListSize("Incidents")
         For j = 0 To numItems - 1
             Dim probrat As Double = 0
-            Dim tsgt24 As Boolean = False
+            Dim bTimeSpan24 As Boolean = False
             SIS.OpenList("Incidents", j)
 
             Try
@@ -516,12 +516,12 @@ Partial Public Class CrimeWizard
                 End If
 
                 If probrat > maxprob Then maxprob = probrat
-                tsgt24 = ts.TotalHours > 24
+                bTimeSpan24 = ts.TotalHours > 24
             Catch ex As Exception
                 ' Unreadable or unparsable dates give -1.
                 probrat = -1
             End Try
-            SIS.SetInt(0, 0, "bTimeSpan24&", tsgt24)
+            SIS.SetInt(0, 0, "bTimeSpan24&", bTimeSpan24)
             ' A ratio above 1 is stored as -1, the same marker as a bad span, so the probability
             ' threshold keeps it.
             If probrat > 1 Then
